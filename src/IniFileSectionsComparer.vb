@@ -1,0 +1,43 @@
+Partial Public Class IniFile
+
+    ''' <summary>
+    ''' Orders sections by name for IniFile.Sort with SortSectionNamesOnly. The order is reversed
+    ''' for Descending.
+    ''' </summary>
+    Private Class SectionsComparer
+        Implements IComparer(Of Section)
+
+        Private mSortOrder As SortOrder
+
+        Public Sub New(ByVal eSortOrder As SortOrder)
+            mSortOrder = eSortOrder
+        End Sub
+
+        Public Function Compare(ByVal x As Section, ByVal y As Section) As Integer Implements System.Collections.Generic.IComparer(Of Section).Compare
+
+            ' Numeric comparison applies only when both names are numeric, so the sections "9" and
+            ' "10" sort as 9 then 10.
+            If IsNumeric(x.Name) AndAlso IsNumeric(y.Name) Then
+
+                If mSortOrder = SortOrder.Ascending Then
+                    Return CInt(x.Name).CompareTo(CInt(y.Name))
+                Else
+                    Return CInt(y.Name).CompareTo(CInt(x.Name))
+                End If
+
+            End If
+
+            'the section names are not numbers
+            'treat them as strings
+            If mSortOrder = SortOrder.Ascending Then
+                ' Case is ignored, so "Main" and "MAIN" compare equal.
+                Return String.Compare(x.Name, y.Name, True)
+            Else
+                Return String.Compare(y.Name, x.Name, True)
+            End If
+
+        End Function
+
+    End Class
+
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuMainMenu As MenuStrip
+    Friend WithEvents ToolStripContainer1 As ToolStripContainer
+    Friend WithEvents mnuFile As ToolStripMenuItem
+    Friend WithEvents mnuFileNew As ToolStripMenuItem
+    Friend WithEvents mnuFileOpen As ToolStripMenuItem
+    Friend WithEvents mnuFileSave As ToolStripMenuItem
+    Friend WithEvents mnuFileSaveAs As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripSeparator
+    Friend WithEvents mnuFileExit As ToolStripMenuItem
+    Friend WithEvents mnuHelp As ToolStripMenuItem
+    Friend WithEvents mnuHelpAbout As ToolStripMenuItem
+    Friend WithEvents mnuFileRecentFiles As ToolStripMenuItem
+    Friend WithEvents mnuFileRecentFilesSeparator As ToolStripSeparator
+    Friend WithEvents mnuEdit As ToolStripMenuItem
+    Friend WithEvents mnuEditAddFolder As ToolStripMenuItem
+    Friend WithEvents mnuEditAddItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As ToolStripSeparator
+    Friend WithEvents mnuEditRepeat As ToolStripMenuItem
+    Friend WithEvents mnuEditMoveUp As ToolStripMenuItem
+    Friend WithEvents mnuEditMoveDown As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As ToolStripSeparator
+    Friend WithEvents mnuEditRename As ToolStripMenuItem
+    Friend WithEvents mnuEditDelete As ToolStripMenuItem
+    Friend WithEvents mnuSearch As ToolStripMenuItem
+    Friend WithEvents mnuSearchFind As ToolStripMenuItem
+    Friend WithEvents mnuSearchFindNext As ToolStripMenuItem
+    Friend WithEvents mnuView As ToolStripMenuItem
+    Friend WithEvents mnuViewToolbar As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As ToolStripSeparator
+    Friend WithEvents mnuViewExpandTree As ToolStripMenuItem
+    Friend WithEvents mnuViewCollapseTree As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As ToolStripSeparator
+    Friend WithEvents mnuViewOptions As ToolStripMenuItem
+    Friend WithEvents txtDescription As MyTextBox
+    Friend WithEvents tvTreeView1 As XmlTreeView
+    Friend WithEvents lvListView1 As XmlListView
+    Friend WithEvents mnuEditMoveTo As ToolStripMenuItem
+    Friend WithEvents StatusBar1 As StatusStrip
+    Friend WithEvents mnuViewSortedList As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripSeparator
+    Friend WithEvents sbpItemsCount As ToolStripStatusLabel
+    Friend WithEvents mnuViewStatusbar As ToolStripMenuItem
+    Friend WithEvents mnuFileSetPassword As ToolStripMenuItem
+    Friend WithEvents mnuFileChangePassword As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As ToolStripSeparator
+    Friend WithEvents NotifyIcon1 As NotifyIcon
+End Class
