@@ -324,8 +324,6 @@ Partial Public Class frmMain
 
 
 #Region "System Wide Hotkeys"
-    Private WithEvents mHotkey2 As SystemWideHotkey
-    Private WithEvents mHotkey3 As SystemWideHotkey
 
     Private Sub RegisterHotkey(ByVal i As Integer)
         Dim intModifiers As Integer
@@ -578,7 +576,7 @@ Partial Public Class frmMain
     ''' This overload reuses the current password and never creates a new document when opening
     ''' fails.
     ''' </summary>
-    Private Sub OpenFile(ByVal strFileName As String, ByVal blnAddToRecentFiles As Boolean)
+    Private Overloads Sub OpenFile(ByVal strFileName As String, ByVal blnAddToRecentFiles As Boolean)
         Me.OpenFile(strFileName, blnAddToRecentFiles, Me.tvTreeView1.Password, False)
     End Sub
 
@@ -586,7 +584,7 @@ Partial Public Class frmMain
     ''' This returns whether the load succeeded. Recent-file, icon, colour and selection steps run
     ''' only on success, and any error in them is swallowed so the file stays loaded.
     ''' </summary>
-    Private Function OpenFile(ByVal strFileName As String, ByVal blnAddToRecentFiles As Boolean, ByVal pp As String, ByVal blnCreateNewDocIfOpenFail As Boolean) As Boolean
+    Private Overloads Function OpenFile(ByVal strFileName As String, ByVal blnAddToRecentFiles As Boolean, ByVal pp As String, ByVal blnCreateNewDocIfOpenFail As Boolean) As Boolean
         Dim blnRetval As Boolean = Me.OpenFile_2(strFileName, pp)
         If blnRetval Then
             Try
@@ -653,7 +651,7 @@ Partial Public Class frmMain
 
             If strFileName <> String.Empty Then
                 If File.Exists(strFileName) Then
-                    Return Me.OpenFile_1(strFileName, p)
+                    Return Me.OpenFile(strFileName, p)
                 Else
                     MessageBox.Show(Me, Language.ReplaceStringVariable(Language.GetText(908), strFileName), gstrApplicationTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Me.CreateNewDocument()

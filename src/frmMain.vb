@@ -127,6 +127,6 @@ Partial Public Class frmMain
     ''' A Windows Forms timer raises Tick through the message loop on the UI thread. Its handlers
     ''' may touch controls directly, but a slow handler freezes the window until it returns.
     ''' </summary>
-    Private WithEvents mTimer2 As System.Windows.Forms.Timer
+    Private WithEvents mTimer2 As New System.Windows.Forms.Timer
 
 End Class

@@ -401,6 +401,8 @@ Public Class Settings
         Hotkey3 = cIni.ReadKey(mstrSection, _Hotkey3, "4|122") '.2.5, ALT+F11, was New
         LanguageFile = cIni.ReadKey(mstrSection, _LanguageFile, String.Empty)
         SN = cIni.ReadKey(mstrSection, "SN", String.Empty)
+        RemoteVersionLink = cIni.ReadKey(mstrSection, "RemoteVersionLink", RemoteVersionLink)
+        NewVersionDownloadLink = cIni.ReadKey(mstrSection, "NewVersionDownloadLink", NewVersionDownloadLink)
     End Sub
 
 #End Region

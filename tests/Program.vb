@@ -1,0 +1,85 @@
+Imports System.Reflection
+
+''' <summary>
+''' Starts the program's main window in the test host as ts.exe does, and answers its dialogs.
+''' In the test host the program folder is this assembly's folder (Common.gstrApplicationFolder).
+''' </summary>
+Public Module Program
+    Public ReadOnly Property Folder As String
+        Get
+            Return Common.gstrApplicationFolder
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A new default instance of frmMain, shown and loaded, started on a Settings.ini with these
+    ''' lines (key=value of the program's section) or none.
+    ''' </summary>
+    Public Function StartMainWindow(ParamArray astrSettings As String()) As frmMain
+        Global.ts.My.MyProject.Forms.frmMain = Nothing
+        Dim strIni As String = Folder & "Settings.ini"
+        File.WriteAllText(strIni, "[" & Common.gstrApplicationTitle & "]" & vbLf & String.Join(vbLf, astrSettings) & vbLf)
+        Dim frm As frmMain = Global.ts.My.MyProject.Forms.frmMain
+        frm.Show()
+        Pump()
+        Return frm
+    End Function
+
+    ''' <summary>
+    ''' Runs the message loop for a while, so that Shown, timers and posted messages are handled.
+    ''' </summary>
+    Public Sub Pump(Optional ByVal intMilliseconds As Integer = 300)
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        While sw.ElapsedMilliseconds < intMilliseconds
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        End While
+    End Sub
+
+    ''' <summary>
+    ''' Calls a private member of the main window, as its menus and events do.
+    ''' </summary>
+    Public Function CallPrivate(ByVal obj As Object, ByVal strName As String, ParamArray args As Object()) As Object
+        Dim types As Type() = args.Select(Function(a) a.GetType()).ToArray()
+        Dim mi As MethodInfo = obj.GetType().GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, types, Nothing)
+        Return mi.Invoke(obj, args)
+    End Function
+
+    Public Function GetPrivate(ByVal obj As Object, ByVal strName As String) As Object
+        Return obj.GetType().GetField(strName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(obj)
+    End Function
+
+    ''' <summary>
+    ''' When the next modal form whose type name is strFormType (a dialog of the program, or Mono's
+    ''' "MessageBoxForm") opens, hands it to answer; the answer closes it, e.g. with a button click.
+    ''' Returns a list that receives the texts the form showed.
+    ''' </summary>
+    Public Function OnDialog(ByVal strFormType As String, ByVal answer As Action(Of Form)) As List(Of String)
+        Dim lstTexts As New List(Of String)
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                     If frm.GetType().Name = strFormType AndAlso frm.Visible AndAlso frm.Modal Then
+                                         tmr.Stop()
+                                         lstTexts.Add(frm.Text)
+                                         lstTexts.AddRange(AllControls(frm).Select(Function(c) c.Text))
+                                         answer(frm)
+                                         Exit For
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return lstTexts
+    End Function
+
+    ''' <summary>
+    ''' Clicks the button of a dialog whose text is strText (e.g. "&amp;Yes" or "OK" of a message box).
+    ''' </summary>
+    Public Sub ClickButton(ByVal frm As Form, ByVal strText As String)
+        AllControls(frm).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = strText).PerformClick()
+    End Sub
+
+    Public Function AllControls(ByVal ctl As Control) As IEnumerable(Of Control)
+        Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+End Module
