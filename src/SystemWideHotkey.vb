@@ -106,6 +106,8 @@ Public Class SystemWideHotkey
 	''' The Keys code of a name of the key list; -1 for "(None)" or any other text.
 	''' </summary>
 	Public Shared Function GetKeyCode(ByVal strKeyName As String) As Integer
+		If strKeyName = GetKeyName(-1) Then Return -1
+
 		For intCode As Integer = Keys.D0 To Keys.F24
 			If GetKeyName(intCode) = strKeyName Then Return intCode
 		Next

@@ -5,6 +5,8 @@ Imports System.Reflection
 ''' In the test host the program folder is this assembly's folder (Common.gstrApplicationFolder).
 ''' </summary>
 Public Module Program
+    Private mfrmLast As frmMain
+
     Public ReadOnly Property Folder As String
         Get
             Return Common.gstrApplicationFolder
@@ -16,10 +18,13 @@ Public Module Program
     ''' lines (key=value of the program's section) or none.
     ''' </summary>
     Public Function StartMainWindow(ParamArray astrSettings As String()) As frmMain
+        ' The window before this one gives its global hotkeys back, as it does when it closes.
+        If mfrmLast IsNot Nothing AndAlso Not mfrmLast.IsDisposed Then CallPrivate(mfrmLast, "UnRegisterHotkeys")
         Global.ts.My.MyProject.Forms.frmMain = Nothing
         Dim strIni As String = Folder & "Settings.ini"
         File.WriteAllText(strIni, "[" & Common.gstrApplicationTitle & "]" & vbLf & String.Join(vbLf, astrSettings) & vbLf)
         Dim frm As frmMain = Global.ts.My.MyProject.Forms.frmMain
+        mfrmLast = frm
         frm.Show()
         Pump()
         Return frm
@@ -63,6 +68,9 @@ Public Module Program
                                          tmr.Stop()
                                          lstTexts.Add(frm.Text)
                                          lstTexts.AddRange(AllControls(frm).Select(Function(c) c.Text))
+                                         ' Mono's message box paints its text, which it keeps in a field.
+                                         lstTexts.AddRange(frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).
+                                                           Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(frm))))
                                          answer(frm)
                                          Exit For
                                      End If
