@@ -90,4 +90,45 @@ Public Module Program
     Public Function AllControls(ByVal ctl As Control) As IEnumerable(Of Control)
         Return ctl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
+
+    ''' <summary>
+    ''' A copy of the program's Sample.ftdf in the temp folder, under the name strName.
+    ''' </summary>
+    Public Function CopyOfSample(ByVal strName As String) As String
+        Dim strFile As String = Path.Combine(Path.GetTempPath(), strName)
+        File.Copy(Folder & "Sample.ftdf", strFile, True)
+        Return strFile
+    End Function
+
+    ''' <summary>
+    ''' An answer for Mono's Open/Save file dialog (form type "DialogForm"): types strFileName as the
+    ''' file name and clicks Open or Save.
+    ''' </summary>
+    Public Function ChooseFile(ByVal strFileName As String) As Action(Of Form)
+        Return Sub(f)
+                   AllControls(f).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("*.")).Text = strFileName
+                   AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' Answers modal forms that open one after another, each step as OnDialog does for one; a step
+    ''' is armed when the one before it is answered. Returns the messages of the message boxes.
+    ''' </summary>
+    Public Function OnDialogs(ParamArray aSteps As (FormType As String, Answer As Action(Of Form))()) As List(Of String)
+        Dim lstMessages As New List(Of String)
+        Dim arm As Action(Of Integer) = Nothing
+        arm = Sub(i)
+                  If i < aSteps.Length Then
+                      OnDialog(aSteps(i).FormType, Sub(f)
+                                                       If f.GetType().Name = "MessageBoxForm" Then lstMessages.Add(CStr(GetPrivate(f, "msgbox_text")))
+                                                       arm(i + 1)
+                                                       aSteps(i).Answer(f)
+                                                   End Sub)
+                  End If
+              End Sub
+        arm(0)
+        Return lstMessages
+    End Function
+
 End Module
