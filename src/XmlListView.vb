@@ -792,8 +792,9 @@ Public Class XmlListView
             Me.BeginUpdate()
             lviItemToMove.Remove()
             ' Removing the moved row shifts the lower row up by one. For a row at 2, the lower row
-            ' goes from 3 to 2, and inserting at 3 puts the moved row after it.
-            Me.Items.Insert(lviLowerItem.Index + 1, lviItemToMove)
+            ' goes from 3 to 2, and inserting at 3 puts the moved row after it. IndexOf is asked,
+            ' as Mono's Index keeps the old position until EndUpdate.
+            Me.Items.Insert(Me.Items.IndexOf(lviLowerItem) + 1, lviItemToMove)
             lviItemToMove.Selected = True
             lviItemToMove.Focused = True
             lviItemToMove.EnsureVisible()

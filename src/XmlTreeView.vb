@@ -615,9 +615,10 @@ Public Class XmlTreeView
             ' The ".." row is added only below the top level, as the first row.
             If Not tvnNode.Parent Is Nothing Then mlvTargetXmlListView.AddItem("..", Nothing)
 
+            ' A folder row takes its tree node's Name, the key the list finds the row by.
             xNodeList = xNode.SelectNodes(mcXmlData.Folder)
             For i = 0 To xNodeList.Count - 1
-               mlvTargetXmlListView.AddItem(GetXmlValue(xNodeList.Item(i), mcXmlData.Title), xNodeList.Item(i))
+               mlvTargetXmlListView.AddItem(GetXmlValue(xNodeList.Item(i), mcXmlData.Title), xNodeList.Item(i)).Name = GetLinkedTreeNode(xNodeList.Item(i)).Name
             Next
 
             xNodeList = xNode.SelectNodes(mcXmlData.Item)

@@ -45,7 +45,7 @@ Partial Public Class frmMain
     End Function
 
 
-    Private Function IsShortcutExist(ByVal strText As String) As Boolean
+    Private Function IsShortcutExist(ByVal strText As String, Optional ByVal xndOwnNode As System.Xml.XmlNode = Nothing) As Boolean
         Dim xndNode As System.Xml.XmlNode = Nothing
 
         If strText = String.Empty Then Return False
@@ -54,9 +54,10 @@ Partial Public Class frmMain
                                           mcXmlData.Shortcut, _
                                           CBool(gSettings.CaseSensitiveShortcut))
 
-        ' Finding the shortcut on the selected item itself is not a conflict.
+        ' Finding the shortcut on the item being modified is not a conflict. A new item has no
+        ' node yet, so any item holding the shortcut is one.
         If xndNode Is Nothing OrElse _
-            xndNode Is lvListView1.SelectedItem.Tag Then
+            xndNode Is xndOwnNode Then
 
             Return False
         Else
@@ -402,7 +403,7 @@ Partial Public Class frmMain
         If drResult = Windows.Forms.DialogResult.OK Then
             ' The dialog's tree is a copy, so only the node name is carried back. GetNodeByName
             ' then maps that name onto the real tree.
-            strNodeName = frmMoveTo.TreeView1.SelectedNode.Name
+            strNodeName = CStr(frmMoveTo.TreeView1.Tag)
 
             If blnMoveTreeNode Then
                 tvTreeView1.MoveNodeTo(tvTreeView1.SelectedNode, _

@@ -90,7 +90,7 @@ Partial Public Class frmMain
 
             ' A shortcut that IsShortcutExist reports as taken is dropped. The item is saved with
             ' an empty shortcut and the rest of the edit still applies.
-            If IsShortcutExist(strShortcut) Then
+            If IsShortcutExist(strShortcut, xNode) Then
                 strShortcut = String.Empty
             End If
 

@@ -43,7 +43,7 @@ Partial Public Class frmMain
         x.InitOptions(Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.ForeColor), Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.BackColor), Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.Font), Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.Font2), cFunc.ConvertVariablePathToReal(Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.Icon1)))
         x.TopMost = TopMost
         If x.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Me.AddNewItem(New String() {x.txtTitle.Text, x.txtShortcut.Text, x.ControlKeysField, x.txtDescription.Text, x.ForeColorField, x.BackColorField, x.FontField, x.IconField1, String.Empty, x.Font2Field})
+            Me.AddNewItem(New String() {x.txtTitle.Text, x.txtShortcut.Text, x.ControlKeysField, x.txtDescription.Text, x.ForeColorField, x.BackColorField, x.FontField, cFunc.ConvertRealPathToVariable(x.IconField1), String.Empty, x.Font2Field})
         End If
         x.Close()
     End Sub
