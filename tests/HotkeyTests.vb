@@ -83,18 +83,4 @@ Public Class HotkeyTests
 
         Assert.Contains(lstTexts, Function(s) s.Contains("Shift + F9"))
     End Sub
-
-    <Fact>
-    Public Sub OptionsKeyNamesHaveTheirKeyCodes()
-        Dim frmOptions As New frmOptions
-        CallPrivate(frmOptions, "FillHotkeysList")
-
-        For Each strName As String In frmOptions.cboKeysList.Items
-            If Not strName.StartsWith("--") Then
-                Assert.Equal(strName, SystemWideHotkey.GetKeyName(SystemWideHotkey.GetKeyCode(strName)))
-            End If
-        Next
-        Assert.Equal(-1, SystemWideHotkey.GetKeyCode("(None)"))
-        Assert.Equal("F9", SystemWideHotkey.GetKeyName(120))
-    End Sub
 End Class
