@@ -36,27 +36,18 @@ Public Class HotkeyTests
     End Sub
 
     <Fact>
-    Public Sub Hotkey2ReplacesTypedShortcut()
+    Public Sub Hotkey2ReplacesTypedShortcutAndLeavesAnUnknownOne()
         Dim frm As frmMain = StartMainWindow()
-        Dim txtTarget As TextBox = OpenTarget("say hlo")
 
-        PressKeys("shift+F10")
-        Pump(2000)
+        For Each astrCase As String() In {({"say hlo", "say Hello, how are you?"}), ({"say xyz", "say xyz"})}
+            Dim txtTarget As TextBox = OpenTarget(astrCase(0))
 
-        Assert.Equal("say Hello, how are you?", txtTarget.Text)
-        txtTarget.FindForm().Close()
-    End Sub
+            PressKeys("shift+F10")
+            Pump(2000)
 
-    <Fact>
-    Public Sub Hotkey2LeavesUnknownShortcut()
-        Dim frm As frmMain = StartMainWindow()
-        Dim txtTarget As TextBox = OpenTarget("say xyz")
-
-        PressKeys("shift+F10")
-        Pump(2000)
-
-        Assert.Equal("say xyz", txtTarget.Text)
-        txtTarget.FindForm().Close()
+            Assert.Equal(astrCase(1), txtTarget.Text)
+            txtTarget.FindForm().Close()
+        Next
     End Sub
 
     <Fact>
