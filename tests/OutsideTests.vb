@@ -166,14 +166,21 @@ Public Class OutsideTests
         Try
             Dim frm As frmMain = StartMainWindow("RemoteVersionLink=" & strSite & "version", "NewVersionDownloadLink=" & strSite & "link")
             Dim exDownload As Exception = Nothing
-            Dim lstTexts As List(Of String) = OnDialog("frmUpdate", Sub(f)
-                                                                        exDownload = Thrown(Sub() ClickButton(f, "Download"))
-                                                                        f.Close()
-                                                                    End Sub)
+            Dim blnNewVersionShown As Boolean
+            OnDialog("frmUpdate", Sub(f)
+                                      ' The dialog runs on the worker thread, whose Load may still be filling in its texts.
+                                      Dim sw As Stopwatch = Stopwatch.StartNew()
+                                      Do
+                                          blnNewVersionShown = AllControls(f).Any(Function(c) c.Text.Contains("9.99"))
+                                          Pump(20)
+                                      Loop Until blnNewVersionShown OrElse sw.ElapsedMilliseconds > 5000
+                                      exDownload = Thrown(Sub() ClickButton(f, "Download"))
+                                      f.Close()
+                                  End Sub)
             frm.mnuHelpCheckForUpdates.PerformClick()
             WaitForUpdateCheck(frm)
 
-            Assert.Contains(lstTexts, Function(s) s.Contains("9.99"))
+            Assert.True(blnNewVersionShown)
             Assert.Equal({"/version", "/link"}, lstAsked)
             Assert.IsType(Of Win32Exception)(exDownload)
             Assert.Contains("frmUpdate.cmdOK_Click", exDownload.StackTrace)
