@@ -321,13 +321,6 @@ Public Class OutsideTests
     End Function
 
     ''' <summary>
-    ''' The text of Mono's message box, which it draws rather than holds in a control.
-    ''' </summary>
-    Private Shared Function MessageText(ByVal frm As Form) As String
-        Return CStr(GetPrivate(frm, "msgbox_text"))
-    End Function
-
-    ''' <summary>
     ''' The exception the action throws, unwrapped from reflection's, or Nothing.
     ''' </summary>
     Private Shared Function Thrown(ByVal action As Action) As Exception

@@ -68,9 +68,7 @@ Public Module Program
                                          tmr.Stop()
                                          lstTexts.Add(frm.Text)
                                          lstTexts.AddRange(AllControls(frm).Select(Function(c) c.Text))
-                                         ' Mono's message box paints its text, which it keeps in a field.
-                                         lstTexts.AddRange(frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).
-                                                           Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(frm))))
+                                         If strFormType = "MessageBoxForm" Then lstTexts.Add(MessageText(frm))
                                          answer(frm)
                                          Exit For
                                      End If
@@ -78,6 +76,13 @@ Public Module Program
                              End Sub
         tmr.Start()
         Return lstTexts
+    End Function
+
+    ''' <summary>
+    ''' The text of Mono's message box, which it draws rather than holds in a control.
+    ''' </summary>
+    Public Function MessageText(ByVal frm As Form) As String
+        Return CStr(GetPrivate(frm, "msgbox_text"))
     End Function
 
     ''' <summary>
@@ -121,7 +126,7 @@ Public Module Program
         arm = Sub(i)
                   If i < aSteps.Length Then
                       OnDialog(aSteps(i).FormType, Sub(f)
-                                                       If f.GetType().Name = "MessageBoxForm" Then lstMessages.Add(CStr(GetPrivate(f, "msgbox_text")))
+                                                       If f.GetType().Name = "MessageBoxForm" Then lstMessages.Add(MessageText(f))
                                                        arm(i + 1)
                                                        aSteps(i).Answer(f)
                                                    End Sub)

@@ -22,7 +22,7 @@ Public Class ViewOptionsTests
     Private Shared Function AnswerMessageBox() As List(Of String)
         Dim lstTexts As New List(Of String)
         OnDialog("MessageBoxForm", Sub(f)
-                                       lstTexts.Add(CStr(GetPrivate(f, "msgbox_text")))
+                                       lstTexts.Add(MessageText(f))
                                        ClickButton(f, "OK")
                                    End Sub)
         Return lstTexts
