@@ -217,16 +217,18 @@ Public Class XmlTreeView
       Try
          meEncryptionType = eEncryptionType
 
-         'Load File
+         'Load File into a new document, which replaces the open one only once it has loaded
+         Dim xDocument As New XmlDocument
          If strPassword = String.Empty Then
-            mXmlDocument.Load(strFileName)
+            xDocument.Load(strFileName)
          Else
             If eEncryptionType = EncryptionType.Binary Then
-               mXmlDocument.LoadXml(Rijndael.DecryptFromBytes(IO.File.ReadAllBytes(strFileName), strPassword))
+               xDocument.LoadXml(Rijndael.DecryptFromBytes(IO.File.ReadAllBytes(strFileName), strPassword))
             Else
-               mXmlDocument.LoadXml(Rijndael.DecryptFromBase64(IO.File.ReadAllText(strFileName), strPassword))
+               xDocument.LoadXml(Rijndael.DecryptFromBase64(IO.File.ReadAllText(strFileName), strPassword))
             End If
          End If
+         mXmlDocument = xDocument
 
          'Create tree
          Call CreateTree()

@@ -130,13 +130,12 @@ Public Class frmAddItem
     End Sub
 
     ''' <summary>
-    ''' Plain Enter stays a new line here. Only Ctrl+Enter closes the form with OK.
+    ''' Plain Enter stays a new line here. Only Ctrl+Enter clicks OK (nothing while OK is greyed).
     ''' </summary>
     Private Sub txtDescription_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDescription.KeyDown
         If e.KeyCode = Keys.Enter Then
             If e.Control = True Then
-                Me.DialogResult = System.Windows.Forms.DialogResult.OK
-                Me.Close()
+                Me.cmdOK.PerformClick()
             End If
         End If
     End Sub

@@ -419,7 +419,7 @@ Partial Public Class frmMain
 
 
     Private Sub SendText(ByVal blnBack As Boolean)
-        If lvListView1.SelectedItem IsNot Nothing Then
+        If lvListView1.SelectedItem IsNot Nothing AndAlso Not mcXmlData.IsGoToParenItem(lvListView1.SelectedItem) Then
             Try
                 Dim frmsState As FormWindowState = Me.WindowState
 

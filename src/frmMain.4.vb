@@ -240,7 +240,8 @@ Partial Public Class frmMain
     End Sub
     Private Sub SetFormSize()
         gSettings.ReadFormRectangle(Me)
-        gSettings.ReadFormWindowState(Me)
+        ' A start minimized by /m stays minimized; the saved state is never Minimized.
+        If Me.WindowState <> FormWindowState.Minimized Then gSettings.ReadFormWindowState(Me)
 
         ' SplitterDistance throws when the stored value is not a number or does not fit the
         ' current split size. The exception is ignored and the splitter keeps its current
@@ -460,6 +461,9 @@ Partial Public Class frmMain
     Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
         UnRegisterHotkeys()
         SaveProgramSettings()
+        ' The tray icon goes with the window, not later in a finalizer.
+        NotifyIcon1.Visible = False
+        NotifyIcon1.Dispose()
     End Sub
 
     ' ********************************************************************************************************************************************************************

@@ -211,6 +211,14 @@ Public Class frmOptions
 
     Private Sub cmdOK_Click(sender As System.Object, e As System.EventArgs) Handles cmdOK.Click
 
+        ' "0|-1" is exempt, so several hotkeys may share that value; any other repeated value is
+        ' rejected. This check runs before anything is written to gSettings. Returning keeps the
+        ' dialog open and skips the registry write and LoadNewOptions.
+        If (mstrHotkey1 = mstrHotkey2 AndAlso mstrHotkey1 <> "0|-1") OrElse (mstrHotkey1 = mstrHotkey3 AndAlso mstrHotkey1 <> "0|-1") OrElse (mstrHotkey2 = mstrHotkey3 AndAlso mstrHotkey2 <> "0|-1") Then
+            MessageBox.Show(Me, Language.GetText(905), gstrApplicationTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
+
         gSettings.ShowTreeLines = If(chkShowTreeLines.Checked, "1", "0")
         gSettings.ShowTreeRootLines = If(chkShowTreeRootLines.Checked, "1", "0")
         gSettings.ShowListGridLines = If(chkShowListGridLines.Checked, "1", "0")
@@ -252,13 +260,6 @@ Public Class frmOptions
             gSettings.SaveIconsList(mIcons)
         End If
 
-        ' "0|-1" is exempt, so several hotkeys may share that value; any other repeated value is
-        ' rejected. This check runs only after gSettings has been assigned above. Returning keeps
-        ' the dialog open and skips the registry write and LoadNewOptions.
-        If (mstrHotkey1 = mstrHotkey2 AndAlso mstrHotkey1 <> "0|-1") OrElse (mstrHotkey1 = mstrHotkey3 AndAlso mstrHotkey1 <> "0|-1") OrElse (mstrHotkey2 = mstrHotkey3 AndAlso mstrHotkey2 <> "0|-1") Then
-            MessageBox.Show(Me, Language.GetText(905), gstrApplicationTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return
-        End If
         WriteToRegistry()
         frmMain.LoadNewOptions()
 

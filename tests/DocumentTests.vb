@@ -81,6 +81,24 @@ Public Class DocumentTests
         Assert.Empty(frm.tbOpen.DropDownItems)
     End Sub
 
+    ''' <summary>A file that is not a document says so and leaves the open document as it was.</summary>
+    <Fact>
+    Public Sub OpeningAFileThatIsNotADocumentKeepsTheOpenOne()
+        Dim strFile As String = CopyOfSample("ts_other.ftdf")
+        Dim strJunk As String = Path.Combine(Path.GetTempPath(), "ts_junk.ftdf")
+        File.WriteAllText(strJunk, "this is not xml")
+        Dim frm As frmMain = StartMainWindow("LastFile=" & strFile)
+
+        Dim lstMessages As List(Of String) = OnDialogs(("MessageBoxForm", Sub(f) ClickButton(f, "OK")))
+        CallPrivate(frm, "OpenFile", strJunk, True, String.Empty, False)
+        Assert.Single(lstMessages)
+        EditFirstItem(frm, "kept after a bad open")
+        frm.tbSave.PerformClick()
+        Assert.Contains("kept after a bad open", File.ReadAllText(strFile))
+        File.Delete(strFile)
+        File.Delete(strJunk)
+    End Sub
+
     ''' <summary>Job 5: Save As writes plain XML and names the file in the title; Save writes it again.</summary>
     <Fact>
     Public Sub SaveAsWritesPlainXmlAndTitleShowsFile()

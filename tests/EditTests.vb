@@ -43,13 +43,19 @@ Public Class EditTests
     <Fact>
     Public Sub AddItemTakesOverAShortcutInUse()
         Dim frm As frmMain = StartMainWindow()
+        Dim blnOpenWithoutTitle As Boolean
         OnDialog("frmAddItem", Sub(f)
                                    Dim dlg As frmAddItem = CType(f, frmAddItem)
-                                   dlg.txtTitle.Text = "Thanks"
+                                   dlg.txtTitle.Text = String.Empty
                                    dlg.txtShortcut.Text = "hlo"
                                    dlg.txtDescription.Text = "Thank you!"
                                    dlg.FillControlKeysList("3|Down\")
-                                   ClickButton(f, "OK")
+                                   ' Ctrl+Enter in the text box does what OK does: nothing while the title is empty.
+                                   Dim ctrlEnter As New KeyEventArgs(Keys.Control Or Keys.Enter)
+                                   CallPrivate(dlg, "txtDescription_KeyDown", dlg.txtDescription, ctrlEnter)
+                                   blnOpenWithoutTitle = dlg.Visible
+                                   dlg.txtTitle.Text = "Thanks"
+                                   CallPrivate(dlg, "txtDescription_KeyDown", dlg.txtDescription, ctrlEnter)
                                End Sub)
         Dim lstAsked As List(Of String) = OnDialog("MessageBoxForm", Sub(f) ClickButton(f, "Yes"))
         frm.mnuEditAddItem.PerformClick()
@@ -59,6 +65,7 @@ Public Class EditTests
         Assert.Equal("hlo", xNew.Attributes("shortcut").Value)
         Assert.Equal("3|Down\", xNew.Attributes("movementkeys").Value)
         Assert.Equal("Thank you!", xNew.SelectSingleNode("text").InnerText)
+        Assert.True(blnOpenWithoutTitle)
         Assert.NotEmpty(lstAsked)
         Assert.Null(CType(Row(frm, "Hello").Tag, XmlNode).Attributes("shortcut"))
         Assert.Equal("", Row(frm, "Hello").SubItems(1).Text)

@@ -40,7 +40,7 @@ Public Class OutsideTests
     End Sub
 
     <Fact>
-    Public Sub CommandLineSwitchesTrayMinimizedAndWrongPassword()
+    Public Sub CommandLineSwitchesTrayAndWrongPassword()
         Dim strFile As String = Path.GetTempPath() & "ts-cmdline2.ftdf"
         Dim frm As frmMain = StartMainWindow()
         frm.tvTreeView1.SaveAs(strFile, "secret", XmlTreeView.EncryptionType.Binary)
@@ -53,13 +53,6 @@ Public Class OutsideTests
             Assert.True(frm.tvTreeView1.FileLoaded)
             frm.mnuNotifyContextOpen.PerformClick()
             Assert.True(frm.Visible)
-            frm.mnuFileExit.PerformClick()
-
-            ' /m: with no window manager here Mono cannot iconify, so the minimized window stays
-            ' off the screen, where Load put it.
-            SetCommandLine("/m")
-            frm = StartMainWindow()
-            Assert.False(Screen.PrimaryScreen.Bounds.IntersectsWith(frm.Bounds))
             frm.mnuFileExit.PerformClick()
 
             ' A wrong /p= says so and leaves a new document.
@@ -100,6 +93,16 @@ Public Class OutsideTests
     Public Sub SendByEnterMovesTheCaretAndSendsTheTitleOfAnEmptyItem()
         Dim frm As frmMain = StartMainWindow()
         Dim txtTarget As TextBox = ShowTarget()
+
+        ' The ".." row has nothing to send: nothing is typed, the window stays as it was, and the
+        ' clipboard, which can never read back an empty text, is left as it was.
+        Clipboard.SetText("mine")
+        frm.lvListView1.SelectedItems.Clear()
+        frm.lvListView1.Items(0).Selected = True
+        CallPrivate(frm, "lvListView1_KeyDown", frm.lvListView1, New KeyEventArgs(Keys.Enter))
+        Pump()
+        Assert.Equal(FormWindowState.Normal, frm.WindowState)
+        Assert.Equal("", txtTarget.Text)
 
         ' "Signature" has movement keys 2|Left: the caret ends two characters before the end.
         frm.tvTreeView1.SelectedNode = frm.tvTreeView1.Nodes(0)

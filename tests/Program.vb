@@ -21,6 +21,8 @@ Public Module Program
         ' The window before this one gives its global hotkeys back, as it does when it closes.
         If mfrmLast IsNot Nothing AndAlso Not mfrmLast.IsDisposed Then CallPrivate(mfrmLast, "UnRegisterHotkeys")
         Global.ts.My.MyProject.Forms.frmMain = Nothing
+        ' The Run key that every Windows has; Mono's registry store lacks it on a new machine.
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").Close()
         Dim strIni As String = Folder & "Settings.ini"
         File.WriteAllText(strIni, "[" & Common.gstrApplicationTitle & "]" & vbLf & String.Join(vbLf, astrSettings) & vbLf)
         Dim frm As frmMain = Global.ts.My.MyProject.Forms.frmMain

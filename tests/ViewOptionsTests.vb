@@ -113,7 +113,6 @@ Public Class ViewOptionsTests
 
     <Fact>
     Public Sub OptionsOkWritesAndRemovesTheStartupRunValue()
-        Registry.CurrentUser.CreateSubKey(mstrRunKey).Close()
         Dim frm As frmMain = StartMainWindow()
         OnDialog("frmOptions", Sub(f)
                                    Dim o As frmOptions = DirectCast(f, frmOptions)
@@ -160,13 +159,25 @@ Public Class ViewOptionsTests
                                    o.lstHotkeys.SelectedIndex = 1
                                    o.cboKeysList.Text = "F12"
                                    o.chkCtrl.Checked = True
+                                   o.updRecentFilesCount.Value = 3
                                    lstTexts = AnswerMessageBox()
                                    ClickButton(f, "OK")
+                                   o.cmdCancel.PerformClick()
+                               End Sub)
+        frm.mnuViewOptions.PerformClick()
+        ' The refused OK, then Cancel, leaves the settings as they were.
+        Assert.Equal({Language.GetText(905)}, lstTexts)
+        Assert.Equal("0|-1", gSettings.Hotkey2)
+        Assert.Equal("8", gSettings.RecentFilesCount)
+        OnDialog("frmOptions", Sub(f)
+                                   Dim o As frmOptions = DirectCast(f, frmOptions)
+                                   o.lstHotkeys.SelectedIndex = 1
+                                   o.cboKeysList.Text = "F12"
+                                   o.chkCtrl.Checked = True
                                    o.chkAlt.Checked = True
                                    ClickButton(f, "OK")
                                End Sub)
         frm.mnuViewOptions.PerformClick()
-        Assert.Equal({Language.GetText(905)}, lstTexts)
         Assert.All(astrKeys, Sub(k) Assert.Equal(k, SystemWideHotkey.GetKeyName(SystemWideHotkey.GetKeyCode(k))))
         Assert.Equal(-1, SystemWideHotkey.GetKeyCode("(None)"))
         Assert.Equal("2|123", gSettings.Hotkey1)
