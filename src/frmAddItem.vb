@@ -136,6 +136,7 @@ Public Class frmAddItem
         If e.KeyCode = Keys.Enter Then
             If e.Control = True Then
                 Me.cmdOK.PerformClick()
+                e.SuppressKeyPress = True
             End If
         End If
     End Sub
