@@ -6,6 +6,8 @@ Imports System.Reflection
 ''' </summary>
 Public Module Program
     Private mfrmLast As frmMain
+    ''' <summary>The registry key of the programs that start with Windows (option Start with Windows).</summary>
+    Public Const RunKey As String = "Software\Microsoft\Windows\CurrentVersion\Run"
 
     Public ReadOnly Property Folder As String
         Get
@@ -22,7 +24,7 @@ Public Module Program
         If mfrmLast IsNot Nothing AndAlso Not mfrmLast.IsDisposed Then CallPrivate(mfrmLast, "UnRegisterHotkeys")
         Global.ts.My.MyProject.Forms.frmMain = Nothing
         ' The Run key that every Windows has; Mono's registry store lacks it on a new machine.
-        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").Close()
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(RunKey).Close()
         Dim strIni As String = Folder & "Settings.ini"
         File.WriteAllText(strIni, "[" & Common.gstrApplicationTitle & "]" & vbLf & String.Join(vbLf, astrSettings) & vbLf)
         Dim frm As frmMain = Global.ts.My.MyProject.Forms.frmMain

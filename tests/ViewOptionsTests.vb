@@ -5,7 +5,6 @@ Imports Microsoft.Win32
 ''' Jobs 14 to 17: Find / Find Next, the View menu, the Options dialog and the language file.
 ''' </summary>
 Public Class ViewOptionsTests
-    Private Const mstrRunKey As String = "Software\Microsoft\Windows\CurrentVersion\Run"
 
     ''' <summary>
     ''' The lines of the program's section in Settings.ini.
@@ -125,7 +124,7 @@ Public Class ViewOptionsTests
                                    ClickButton(f, "OK")
                                End Sub)
         frm.mnuViewOptions.PerformClick()
-        Dim strValue As String = CStr(Registry.CurrentUser.OpenSubKey(mstrRunKey).GetValue(gSettings.RegistryStartupValueName))
+        Dim strValue As String = CStr(Registry.CurrentUser.OpenSubKey(RunKey).GetValue(gSettings.RegistryStartupValueName))
         Assert.StartsWith("""" & Folder, strValue)
         Assert.EndsWith(".exe"" /s", strValue)
         Assert.False(frm.lvListView1.GridLines)
@@ -142,7 +141,7 @@ Public Class ViewOptionsTests
                                    ClickButton(f, "OK")
                                End Sub)
         frm.mnuViewOptions.PerformClick()
-        Assert.Null(Registry.CurrentUser.OpenSubKey(mstrRunKey).GetValue(gSettings.RegistryStartupValueName))
+        Assert.Null(Registry.CurrentUser.OpenSubKey(RunKey).GetValue(gSettings.RegistryStartupValueName))
         Assert.Contains("StartWithWindows=0", SavedSettings())
         frm.Close()
         Assert.True(frm.IsDisposed)
