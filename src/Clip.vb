@@ -22,9 +22,11 @@ Public Class Clip
 		Wait()
 
 		strShortcut = String.Empty
+		Dim objTimer As Stopwatch = Stopwatch.StartNew()
 
-		' Polls until the clipboard holds non-empty text, pumping messages between reads.
-		While strShortcut.Length = 0
+		' Polls until the clipboard holds non-empty text, pumping messages between reads. When the
+		' copy leaves no text within a second, the shortcut stays empty.
+		While strShortcut.Length = 0 AndAlso objTimer.ElapsedMilliseconds < 1000
 			strShortcut = Clipboard.GetText()
 
 			My.Application.DoEvents()
@@ -43,7 +45,8 @@ Public Class Clip
 		' Writes again until the text reads back unchanged, so the paste below only runs once the
 		' clipboard holds the replacement.
 		Do
-			Clipboard.SetText(strText)
+			' An empty text cannot be set; the clipboard is cleared instead, which reads back empty.
+			If strText = String.Empty Then Clipboard.Clear() Else Clipboard.SetText(strText)
 			strClipboard = Clipboard.GetText()
 
 			My.Application.DoEvents()

@@ -26,8 +26,9 @@ Public Class IconExtractor
   ''' </summary>
   ''' <remarks></remarks>
   Public Enum IconSize
-    Small = 0
-    Large = 1
+    ' The values are the shell's flags: 0 asks for the large icon, 1 for the small one.
+    Small = 1
+    Large = 0
   End Enum
 
 #End Region
@@ -53,6 +54,9 @@ Public Class IconExtractor
     fil.szTypeName = New String(ChrW(0), 80)
 
     lngResult = NativeMethods.SHGetFileInfo(strFileName, 0, fil, Marshal.SizeOf(fil), SHGFI_ICON Or eSize)
+
+    ' Nothing is returned when the shell gives no icon, as GetIcon does.
+    If fil.hIcon.Equals(IntPtr.Zero) Then Return Nothing
 
     ' ToBitmap copies the image, and Icon.FromHandle does not take ownership of the handle. That
     ' is why the handle can be destroyed right after the copy.

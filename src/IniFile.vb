@@ -266,7 +266,7 @@ Public Class IniFile
     ' created.
     If blnMustSave = True Then
 
-      Dim swt As IO.StreamWriter
+      Dim swt As IO.StreamWriter = Nothing
 
       Try
 
@@ -295,6 +295,9 @@ Public Class IniFile
         'don't throw exception simply because i can't write to something that doesn't exist yet, this
         'should be handled by the program.
 
+      Finally
+        ' A write that failed leaves the file open otherwise.
+        If swt IsNot Nothing Then swt.Close()
       End Try
 
     End If
@@ -652,10 +655,10 @@ Public Class IniFile
   Private Function RemoveQuotations(ByVal strValue As String) As String
 
     ' Only a matching pair is stripped: "abc" in double or single quotes gives abc, while a value
-    ' with a quote at just one end is returned as is.
-    If strValue.StartsWith(Chr(34)) AndAlso strValue.EndsWith(Chr(34)) Then
+    ' with a quote at just one end, or a lone quote, is returned as is.
+    If strValue.Length > 1 AndAlso strValue.StartsWith(Chr(34)) AndAlso strValue.EndsWith(Chr(34)) Then
       Return strValue.Substring(1, strValue.Length - 2)
-    ElseIf strValue.StartsWith(Chr(39)) AndAlso strValue.EndsWith(Chr(39)) Then
+    ElseIf strValue.Length > 1 AndAlso strValue.StartsWith(Chr(39)) AndAlso strValue.EndsWith(Chr(39)) Then
       Return strValue.Substring(1, strValue.Length - 2)
     Else
       Return strValue
@@ -666,9 +669,9 @@ Public Class IniFile
   'This Method actualy Puts quotations to the Key VAlue (..., Value) & and handles String White Spaces
   Private Function AddQuotations(ByVal strValue As String) As String
 
-    If strValue.StartsWith(Chr(34)) AndAlso strValue.EndsWith(Chr(34)) Then
-      ' An already quoted value gets a second pair, so RemoveQuotations on read gives back the
-      ' quoted original. Single quotes are never added.
+    If (strValue.StartsWith(Chr(34)) AndAlso strValue.EndsWith(Chr(34))) OrElse (strValue.StartsWith(Chr(39)) AndAlso strValue.EndsWith(Chr(39))) Then
+      ' An already quoted value, in double or single quotes, gets a pair of double quotes, so
+      ' RemoveQuotations on read gives back the quoted original. Single quotes are never added.
       Return Chr(34) & strValue & Chr(34)
     ElseIf strValue.StartsWith(Chr(32)) OrElse strValue.EndsWith(Chr(32)) Then
       Return Chr(34) & strValue & Chr(34)

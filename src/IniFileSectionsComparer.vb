@@ -20,11 +20,16 @@ Partial Public Class IniFile
             If IsNumeric(x.Name) AndAlso IsNumeric(y.Name) Then
 
                 If mSortOrder = SortOrder.Ascending Then
-                    Return CInt(x.Name).CompareTo(CInt(y.Name))
+                    Return CDbl(x.Name).CompareTo(CDbl(y.Name))
                 Else
-                    Return CInt(y.Name).CompareTo(CInt(x.Name))
+                    Return CDbl(y.Name).CompareTo(CDbl(x.Name))
                 End If
 
+            End If
+
+            ' A numeric name comes after any other, so the order stays the same whatever the mix.
+            If IsNumeric(x.Name) <> IsNumeric(y.Name) Then
+                Return If(IsNumeric(x.Name) = (mSortOrder = SortOrder.Ascending), 1, -1)
             End If
 
             'the section names are not numbers

@@ -382,9 +382,9 @@ Public NotInheritable Class Language
     ''' returned as is.
     ''' </summary>
     Private Shared Function RemoveQuotations(ByVal strValue As String) As String
-        If strValue.StartsWith("""") AndAlso strValue.EndsWith("""") Then
+        If strValue.Length > 1 AndAlso strValue.StartsWith("""") AndAlso strValue.EndsWith("""") Then
             Return strValue.Substring(1, strValue.Length - 2)
-        ElseIf strValue.StartsWith("'") AndAlso strValue.EndsWith("'") Then
+        ElseIf strValue.Length > 1 AndAlso strValue.StartsWith("'") AndAlso strValue.EndsWith("'") Then
             Return strValue.Substring(1, strValue.Length - 2)
         Else
             Return strValue

@@ -199,7 +199,7 @@ Public Class RecentFiles
                         key = Registry.LocalMachine.OpenSubKey(strFullPath, True)
                 End Select
                 If (key Is Nothing) Then
-                    key = Registry.CurrentUser.CreateSubKey(strFullPath)
+                    key = If(eTopLevel = RegistryHive.LocalMachine, Registry.LocalMachine, Registry.CurrentUser).CreateSubKey(strFullPath)
                 End If
                 If (key IsNot Nothing) Then
                     For i As Integer = 1 To mstrItems.Count
@@ -222,9 +222,9 @@ Public Class RecentFiles
             strFullPath = strAppPath & "\" & strSubKeyName
             Select Case eTopLevel
                 Case RegistryHive.CurrentUser
-                    key = Registry.CurrentUser.OpenSubKey(strFullPath, True)
+                    key = Registry.CurrentUser.OpenSubKey(strFullPath, False)
                 Case RegistryHive.LocalMachine
-                    key = Registry.LocalMachine.OpenSubKey(strFullPath, True)
+                    key = Registry.LocalMachine.OpenSubKey(strFullPath, False)
             End Select
             If (key IsNot Nothing) Then
                 Dim obj As Object
@@ -255,7 +255,7 @@ Public Class RecentFiles
                     key = Registry.LocalMachine.OpenSubKey(strAppPath, True)
             End Select
             If (key IsNot Nothing) Then
-                key.DeleteSubKey(strSubKeyName)
+                key.DeleteSubKey(strSubKeyName, False)
                 key.Close()
             End If
         Catch ex As Exception

@@ -136,6 +136,8 @@ Public Class Rijndael
 
         index1 = strBase64String.IndexOf(";"c)
         index2 = strBase64String.IndexOf(";"c, index1 + 1)
+        ' Text without both separators is not this format.
+        If index1 < 0 OrElse index2 < 0 Then Throw New RijndaelException(ErrorCode.CorruptedFile)
         strCipher = strBase64String.Substring(index2 + 1)
         strPass = DecryptFromBase(strBase64String.Substring(0, index1), strPassword, ErrorCode.WrongPassword)
         strHash = DecryptFromBase(strBase64String.Substring(index1 + 1, index2 - index1 - 1), strPassword, ErrorCode.CorruptedFile)
@@ -167,7 +169,14 @@ Public Class Rijndael
             Dim memoryStream As New MemoryStream(bytCipher)
             Dim cryptoStream As New CryptoStream(memoryStream, cryptoTransform, CryptoStreamMode.Read)
             Dim bytText As Byte() = New Byte(bytCipher.Length) {}
-            Dim intSizeOfByteText As Integer = cryptoStream.Read(bytText, 0, bytText.Length)
+            Dim intSizeOfByteText As Integer = 0
+            Dim intRead As Integer
+
+            ' A read may return less than asked for, so reading goes on until the stream ends.
+            Do
+                intRead = cryptoStream.Read(bytText, intSizeOfByteText, bytText.Length - intSizeOfByteText)
+                intSizeOfByteText += intRead
+            Loop While intRead > 0
 
             memoryStream.Close()
             cryptoStream.Close()
@@ -227,7 +236,14 @@ Public Class Rijndael
             Dim memoryStream As New MemoryStream(aBytes)
             Dim cryptoStream As New CryptoStream(memoryStream, cryptoTransform, CryptoStreamMode.Read)
             Dim bytText As Byte() = New Byte(aBytes.Length) {}
-            Dim intSizeOfByteText As Integer = cryptoStream.Read(bytText, 0, bytText.Length)
+            Dim intSizeOfByteText As Integer = 0
+            Dim intRead As Integer
+
+            ' A read may return less than asked for, so reading goes on until the stream ends.
+            Do
+                intRead = cryptoStream.Read(bytText, intSizeOfByteText, bytText.Length - intSizeOfByteText)
+                intSizeOfByteText += intRead
+            Loop While intRead > 0
 
             memoryStream.Close()
             cryptoStream.Close()

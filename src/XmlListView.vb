@@ -86,15 +86,15 @@ Public Class XmlListView
                 blnCanSort = True
             End If
             If blnCanSort Then
-                Dim intItem1, intItem2 As Integer
+                Dim dblItem1, dblItem2 As Double
                 ' Text that fails to parse stays 0, so "abc" sorts together with "0". Unlike text
-                ' order, "9" comes before "12".
-                Int32.TryParse(ListViewItemX.SubItems(mintColumnToSort).Text, intItem1)
-                Int32.TryParse(ListViewItemY.SubItems(mintColumnToSort).Text, intItem2)
+                ' order, "9" comes before "12", and "1.5" before "2".
+                Double.TryParse(ListViewItemX.SubItems(mintColumnToSort).Text, dblItem1)
+                Double.TryParse(ListViewItemY.SubItems(mintColumnToSort).Text, dblItem2)
                 If mSortOrder = System.Windows.Forms.SortOrder.Ascending Then
-                    intCompareResult = intItem1.CompareTo(intItem2)
+                    intCompareResult = dblItem1.CompareTo(dblItem2)
                 Else
-                    intCompareResult = intItem2.CompareTo(intItem1)
+                    intCompareResult = dblItem2.CompareTo(dblItem1)
                 End If
             End If
             Return intCompareResult
@@ -122,16 +122,14 @@ Public Class XmlListView
                 blnCanSort = True
             End If
             If blnCanSort Then
-                ' IsNumeric accepts text such as "1.5", but Int32.TryParse then fails and the
-                ' value counts as 0.
+                ' Numbers such as "1.5" compare by their value.
                 If (IsNumeric(ListViewItemX.SubItems(mintColumnToSort).Text) = True) AndAlso (IsNumeric(ListViewItemY.SubItems(mintColumnToSort).Text) = True) Then
-                    Dim intItem1, intItem2 As Integer
-                    Int32.TryParse(ListViewItemX.SubItems(mintColumnToSort).Text, intItem1)
-                    Int32.TryParse(ListViewItemY.SubItems(mintColumnToSort).Text, intItem2)
+                    Dim dblItem1 As Double = CDbl(ListViewItemX.SubItems(mintColumnToSort).Text)
+                    Dim dblItem2 As Double = CDbl(ListViewItemY.SubItems(mintColumnToSort).Text)
                     If mSortOrder = System.Windows.Forms.SortOrder.Ascending Then
-                        intCompareResult = intItem1.CompareTo(intItem2)
+                        intCompareResult = dblItem1.CompareTo(dblItem2)
                     Else
-                        intCompareResult = intItem2.CompareTo(intItem1)
+                        intCompareResult = dblItem2.CompareTo(dblItem1)
                     End If
                 Else
                     ' If either cell is not numeric, both are compared as text, so "12" sorts
@@ -505,7 +503,7 @@ Public Class XmlListView
             ' Title value.
             If Me.TargetXmlTreeView.XmlData.IsFolderElement(Me.Items(e.Item)) Then
                 Me.TargetXmlTreeView.GetLinkedTreeNode(xNode).Text = e.Label
-                Me.TargetXmlTreeView.SyncLabels(CType(Me.SelectedItem.Tag, System.Xml.XmlNode), e.Label)
+                Me.TargetXmlTreeView.SyncLabels(xNode, e.Label)
             ElseIf Me.TargetXmlTreeView.XmlData.IsItemElement(Me.Items(e.Item)) Then
 
                 Me.TargetXmlTreeView.SetXmlValue(xNode, Me.TargetXmlTreeView.XmlData.Title, e.Label)
@@ -619,13 +617,14 @@ Public Class XmlListView
                         If Me.TargetXmlTreeView.XmlData.IsItemElement(lviSource) AndAlso Me.TargetXmlTreeView.XmlData.IsItemElement(targetTreeIem) Then
 
                             For Each lvi As ListViewItem In Me.SelectedItems
-                                ' After Remove, the target's Index is read again, so the row
+                                ' After Remove, the target's place is asked again, so the row
                                 ' always lands just before the target. For rows A B C D, dropping
-                                ' A on C gives B A C D, and dropping D on B gives A D B C.
+                                ' A on C gives B A C D, and dropping D on B gives A D B C. IndexOf
+                                ' is asked, as Mono's Index keeps the old position until EndUpdate.
                                 If lvi.Index < targetTreeIem.Index Then
                                     Me.Items.Remove(lvi)
-                                    Me.Items.Insert(targetTreeIem.Index, lvi).Focused = True
-                                    Me.TargetXmlTreeView.MoveXmlNodeDown(CType(lvi.Tag, System.Xml.XmlNode), CType(targetTreeIem.Tag, System.Xml.XmlNode))
+                                    Me.Items.Insert(Me.Items.IndexOf(targetTreeIem), lvi).Focused = True
+                                    Me.TargetXmlTreeView.MoveXmlNodeUp(CType(lvi.Tag, System.Xml.XmlNode), CType(targetTreeIem.Tag, System.Xml.XmlNode))
                                 ElseIf lvi.Index > targetTreeIem.Index Then
                                     Me.Items.Remove(lvi)
                                     Me.Items.Insert(targetTreeIem.Index, lvi).Focused = True

@@ -101,6 +101,7 @@ Public Class XmlTreeView
       MyBase.New()
 
       XmlData = New XmlElementNames
+      tmrDropWaitTimer.Interval = mintDropWaitTimerInterval
 
       Call FillDefaultImageList()
    End Sub
@@ -325,6 +326,8 @@ Public Class XmlTreeView
                      ' original case. ImageList key lookup ignores case, so the node still finds
                      ' it.
                      DefaultImageList.Images.Add(strIcon1.ToLower, oTempIcon)
+                     ' The image list keeps a copy of the icon.
+                     oTempIcon.Dispose()
                      tvnLinked = GetLinkedTreeNode(xLoopNode)
                      tvnLinked.ImageKey = strIcon1
                   Catch ex As Exception
@@ -347,6 +350,7 @@ Public Class XmlTreeView
                      oTempIcon = New Icon(strIcon2)
 
                      DefaultImageList.Images.Add(strIcon2.ToLower, oTempIcon)
+                     oTempIcon.Dispose()
                      tvnLinked = GetLinkedTreeNode(xLoopNode)
                      tvnLinked.SelectedImageKey = strIcon2
                   Catch ex As Exception
@@ -706,10 +710,9 @@ Public Class XmlTreeView
 
       sb.Append("<" & strXmlRootName & ">" & vbNewLine)
 
-      ' Titles are concatenated straight into markup. A title containing quotes, "<" or "&" makes
-      ' LoadXml throw.
-      sb.Append("<" & mcXmlData.Folder & " " & mcXmlData.Title & "=""" & strTreeRootTitle & """>" & vbNewLine)
-      sb.Append("<" & mcXmlData.Folder & " " & mcXmlData.Title & "=""" & NewFolderTitle & """>" & vbNewLine)
+      ' Titles are escaped for the markup, so quotes, "<" or "&" in them are kept as text.
+      sb.Append("<" & mcXmlData.Folder & " " & mcXmlData.Title & "=""" & Security.SecurityElement.Escape(strTreeRootTitle) & """>" & vbNewLine)
+      sb.Append("<" & mcXmlData.Folder & " " & mcXmlData.Title & "=""" & Security.SecurityElement.Escape(NewFolderTitle) & """>" & vbNewLine)
       sb.Append("</" & mcXmlData.Folder & ">" & vbNewLine)
       sb.Append("</" & mcXmlData.Folder & ">" & vbNewLine)
 
@@ -942,9 +945,9 @@ Public Class XmlTreeView
             mintSearchIndex = -1
             Return SearchResult.NoMoreOccurrences
          Else
+            eReturn = SearchResult.Found
             'select founded item
             If blnSelectFounded Then
-               eReturn = SearchResult.Found
 
                Me.ReselectTreeNode(GetLinkedTreeNode(mSearchResultList(mintSearchIndex).ParentNode))
                mlvTargetXmlListView.SelectItem(mSearchResultList(mintSearchIndex))

@@ -26,7 +26,12 @@ Public Class cFunc
     ' expanded only after that swap, so a path can mix both forms.
     Dim stb As New System.Text.StringBuilder(mintMaxPath)
 
-    NativeMethods.ExpandEnvironmentStrings(strPath, stb, mintMaxPath)
+    Dim intSize As Integer = NativeMethods.ExpandEnvironmentStrings(strPath, stb, mintMaxPath)
+    ' A longer result is not written; it needs a buffer of the size returned.
+    If intSize > mintMaxPath Then
+      stb = New System.Text.StringBuilder(intSize)
+      NativeMethods.ExpandEnvironmentStrings(strPath, stb, intSize)
+    End If
     Return stb.ToString.Trim
   End Function
 

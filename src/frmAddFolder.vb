@@ -146,6 +146,7 @@ Public Class frmAddFolder
             Try
                 Dim icnIcon As Icon = New Icon(frmOpenFile.FileName)
                 picMe.Image = icnIcon.ToBitmap()
+                icnIcon.Dispose()
 
                 picMe.Refresh()
 

@@ -415,6 +415,7 @@ Public Class frmAddItem
             Try
                 Dim objicon As New System.Drawing.Icon(OFD.FileName)
                 picIcon1.Image = objicon.ToBitmap
+                objicon.Dispose()
                 Me.picIcon1.Refresh()
                 Me.IconField1 = OFD.FileName.ToLower
             Catch ex As Exception
@@ -432,6 +433,7 @@ Public Class frmAddItem
             picIcon1.BorderStyle = BorderStyle.None
         Else
             picIcon1.ImageLocation = mstrOriginalIconField1
+            Me.IconField1 = mstrOriginalIconField1
             picIcon1.Enabled = True
             picIcon1.BorderStyle = BorderStyle.FixedSingle
         End If

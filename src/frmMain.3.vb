@@ -106,6 +106,8 @@ Partial Public Class frmMain
                     Dim icoIcon As New System.Drawing.Icon(strPath)
                     tvTreeView1.DefaultImageList.Images.Add(strPath.ToLower, _
                                                             icoIcon)
+                    ' The image list keeps a copy of the icon.
+                    icoIcon.Dispose()
 
                 Catch ex As Exception
                     LoadIcon = strDefaultKey
@@ -415,6 +417,7 @@ Partial Public Class frmMain
         End If
 
         frmMoveTo.Close()
+        frmMoveTo.Dispose()
     End Sub
 
 

@@ -516,7 +516,7 @@ Partial Public Class frmMain
         mnuEditRepeat.Enabled = False ' disable first then reanable 
         Dim xNode As WinFormXmlNode
 
-        xNode = CType(lvListView1.SelectedItem.Tag, WinFormXmlNode)
+        xNode = CType(lvListView1.SelectedItem?.Tag, WinFormXmlNode)
 
         If xNode IsNot Nothing Then
             If mcXmlData.IsItemElement(lvListView1.SelectedItem) Then
@@ -672,12 +672,12 @@ Partial Public Class frmMain
         End If
     End Sub
     ''' <summary>
-    ''' Every edit is written straight into the selected item's XML node, so a list item must be
-    ''' selected whenever this text changes.
+    ''' Every edit is written straight into the selected item's XML node. With no list item, the
+    ''' edit has no node to go to and is not stored.
     ''' </summary>
     Private Sub TextBox1_TextChanged(ByVal sender As Object, _
                         ByVal e As EventArgs) Handles txtDescription.TextChanged
-        tvTreeView1.SetXmlValue(CType(lvListView1.SelectedItem.Tag, WinFormXmlNode), mcXmlData.Text, txtDescription.Text)
+        tvTreeView1.SetXmlValue(CType(lvListView1.SelectedItem?.Tag, WinFormXmlNode), mcXmlData.Text, txtDescription.Text)
     End Sub
     ' *********************************************************************************************************************************
 
@@ -746,6 +746,8 @@ Partial Public Class frmMain
 
             dlgChangePassword.Close()
         End If
+
+        dlgChangePassword.Dispose()
     End Sub
 
     Private Sub mRecentFiles_Click(ByVal strFileName As String) Handles mRecentFiles.Click

@@ -288,10 +288,10 @@ Partial Public Class frmMain
                 End If
             End If
 
-            ' ShowData rebuilds the list, so the node that was selected before is looked up from
-            ' its Tag and selected again.
+            ' ShowData rebuilds the list, so the node that was selected before is taken from its
+            ' Tag first and selected again.
+            Dim nodSelected As Xml.XmlNode = CType(Me.lvListView1.SelectedItem?.Tag, Xml.XmlNode)
             Me.tvTreeView1.ShowData(Me.tvTreeView1.SelectedNode)
-            Dim nodSelected As Xml.XmlNode = CType(Me.lvListView1.SelectedItem.Tag, Xml.XmlNode)
             Me.lvListView1.SelectItem(nodSelected)
         End If
     End Sub

@@ -76,7 +76,8 @@ Partial Public Class frmMain
 					mnuFileSetPassword.Visible = True
 					mnuFileChangePassword.Visible = False
 				Catch ex As Exception
-					' The error is only reported; the function still returns True.
+					' The error is reported, and the function returns False.
+					blnResult = False
 					MessageBox.Show(Me, Language.ReplaceStringVariable(Language.GetText(909), ex.Message), Common.gstrApplicationTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
 				End Try
 			End If
@@ -143,6 +144,7 @@ Partial Public Class frmMain
 		End If
 
 		frmEP.Close()
+		frmEP.Dispose()
 
 		Return strPassword
 	End Function

@@ -638,6 +638,7 @@ Public Class frmOptions
             Try
                 MyIcon = New Icon(dialog.FileName)
                 MyToolbutton.Image = MyIcon.ToBitmap
+                MyIcon.Dispose()
                 ' The chosen file replaces the entry at the button's Tag. mIcons must already hold
                 ' an entry at that index.
                 mIcons(CInt(MyToolbutton.Tag)) = ConvertRealPathToVariable(dialog.FileName)
@@ -693,7 +694,7 @@ Public Class frmOptions
 
         chkUseDefaultIcons.Enabled = lblnValue
         cboIconSize.Enabled = lblnValue
-        tbToolBar.Enabled = lblnValue
+        tbToolBar.Enabled = lblnValue AndAlso Not chkUseDefaultIcons.Checked
 
     End Sub
 End Class

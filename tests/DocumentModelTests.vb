@@ -12,6 +12,15 @@ Public Class DocumentModelTests
         Return lv.Items.Cast(Of ListViewItem)().Where(Function(i) i.Tag IsNot Nothing).Select(Function(i) i.Text).ToArray()
     End Function
 
+    ''' <summary>Drags the row at intRow, alone selected, and drops it on the row at intTarget.</summary>
+    Private Sub DropRow(ByVal lv As XmlListView, ByVal intRow As Integer, ByVal intTarget As Integer)
+        Dim lviSource As ListViewItem = lv.Items(intRow)
+        lv.SelectedItems.Clear()
+        lviSource.Selected = True
+        Dim pt As Drawing.Point = lv.PointToScreen(lv.Items(intTarget).Bounds.Location + New Drawing.Size(5, 3))
+        CallPrivate(lv, "OnDragDrop", New DragEventArgs(New DataObject(lviSource), 0, pt.X, pt.Y, DragDropEffects.Move, DragDropEffects.Move))
+    End Sub
+
     <Fact>
     Public Sub AddedItemIsSavedAndReadBackWithEveryValue()
         Dim frm As frmMain = StartMainWindow()
@@ -50,6 +59,12 @@ Public Class DocumentModelTests
         Assert.Equal({tsImage.Blank, tsImage.SortUp}, lv.Columns.Cast(Of ColumnHeader)().Select(Function(c) c.ImageKey))
         Assert.Equal("1|1|0", lv.SortInfo)
 
+        ' Detected as numbers, decimals sort by their value.
+        lv.Items(1).SubItems(1).Text = "10.5"
+        lv.Items(2).SubItems(1).Text = "2.5"
+        lv.SortColumn("1|1|2")
+        Assert.Equal({"Regards", "Hello"}, Rows(lv))
+
         frm.mnuViewSortedList.PerformClick()
         Assert.Null(lv.ListViewItemSorter)
         Assert.Equal(ColumnHeaderStyle.Nonclickable, lv.HeaderStyle)
@@ -67,6 +82,11 @@ Public Class DocumentModelTests
         Assert.Equal({"Regards", "Hello"}, Rows(lv))
         Assert.Equal({"Regards", "Hello"}, Titles(xGreetings))
 
+        ' An item dropped on an item lands just before it, in the list and in the document.
+        DropRow(lv, 1, 2)
+        Assert.Equal({"Regards", "Hello"}, Rows(lv))
+        Assert.Equal({"Regards", "Hello"}, Titles(xGreetings))
+
         ' At the top, folders swap with folders only, and the tree follows.
         frm.tvTreeView1.SelectedNode = frm.tvTreeView1.Nodes(0)
         lv.MoveItemDown(lv.Items(1))
@@ -77,11 +97,7 @@ Public Class DocumentModelTests
         Assert.Equal({"Addresses", "Greetings", "Signature"}, Titles(xGreetings.ParentNode))
 
         ' An item dropped on a folder row goes into that folder.
-        Dim lviSignature As ListViewItem = lv.Items(2)
-        lv.SelectedItems.Clear()
-        lviSignature.Selected = True
-        Dim pt As Drawing.Point = lv.PointToScreen(lv.Items(1).Bounds.Location + New Drawing.Size(5, 3))
-        CallPrivate(lv, "OnDragDrop", New DragEventArgs(New DataObject(lviSignature), 0, pt.X, pt.Y, DragDropEffects.Move, DragDropEffects.Move))
+        DropRow(lv, 2, 1)
         Assert.Equal({"Addresses", "Greetings"}, Rows(lv))
         Assert.Equal({"Regards", "Hello", "Signature"}, Titles(xGreetings))
     End Sub

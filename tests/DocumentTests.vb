@@ -181,6 +181,17 @@ Public Class DocumentTests
         rf.MaxItems = 1
         rf.Items = New List(Of String) From {"/x.ftdf", "/y.ftdf"}
         Assert.Equal({"/x.ftdf"}, rf.Items)
+
+        ' Saved under the machine's hive, the list is read back from there.
+        Try
+            rf.Save(Microsoft.Win32.RegistryHive.LocalMachine, "Software	s-tests", "Recent")
+            Dim rfRead As New RecentFiles(New ToolStripMenuItem(), New ToolStripSplitButton())
+            rfRead.Read(Microsoft.Win32.RegistryHive.LocalMachine, "Software	s-tests", "Recent")
+            Assert.Equal({"/x.ftdf"}, rfRead.Items)
+        Finally
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Software	s-tests", False)
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software	s-tests", False)
+        End Try
         rf.Clear()
         Assert.Empty(btn.DropDownItems)
         Assert.False(mnu.Enabled)

@@ -99,7 +99,7 @@ Public Class EditTests
     End Sub
 
     <Fact>
-    Public Sub RenameFolderFromTheListRenamesItsRow()
+    Public Sub RenameFolderFromTheListRenamesItsRowAndAnItemKeepsItsIcon()
         Dim frm As frmMain = StartMainWindow()
         frm.tvTreeView1.SelectedNode = frm.tvTreeView1.Nodes(0)
         SelectRow(frm, "Addresses")
@@ -114,6 +114,19 @@ Public Class EditTests
         Assert.Equal("Mail", tvn.Text)
         Assert.Equal("Mail", XmlOf(tvn).Attributes("title").Value)
         Assert.Same(tvn.Tag, Row(frm, "Mail").Tag)
+
+        ' Default icon checked, then unchecked again: the item keeps its own icon.
+        Dim xSignature As XmlNode = SelectRow(frm, "Signature")
+        frm.tvTreeView1.SetXmlValue(xSignature, "icon1", "AppDir:\sig.ico")
+        frm.lvListView1.Focus()
+        OnDialog("frmAddItem", Sub(f)
+                                   Dim dlg As frmAddItem = CType(f, frmAddItem)
+                                   dlg.chkUseDefaultIcons.Checked = True
+                                   dlg.chkUseDefaultIcons.Checked = False
+                                   ClickButton(f, "OK")
+                               End Sub)
+        frm.mnuEditRename.PerformClick()
+        Assert.Equal("AppDir:\sig.ico", xSignature.Attributes("icon1").Value)
     End Sub
 
     <Fact>

@@ -39,7 +39,9 @@ Public Class HotkeyTests
     Public Sub Hotkey2ReplacesTypedShortcutAndLeavesAnUnknownOne()
         Dim frm As frmMain = StartMainWindow()
 
-        For Each astrCase As String() In {({"say hlo", "say Hello, how are you?"}), ({"say xyz", "say xyz"})}
+        ' With nothing to copy, the clipboard holds no text after the copy: nothing is typed.
+        For Each astrCase As String() In {({"say hlo", "say Hello, how are you?"}), ({"say xyz", "say xyz"}), ({"", ""})}
+            Clipboard.Clear()
             Dim txtTarget As TextBox = OpenTarget(astrCase(0))
 
             PressKeys("shift+F10")

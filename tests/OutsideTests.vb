@@ -120,6 +120,14 @@ Public Class OutsideTests
         frm.mnuXmlListViewContextSend.PerformClick()
         Pump()
         Assert.Equal("Regards", txtTarget.Text)
+
+        ' With no title either, nothing is typed and the clipboard comes back.
+        txtTarget.Clear()
+        frm.tvTreeView1.SetXmlValue(CType(frm.lvListView1.SelectedItem.Tag, XmlNode), "title", String.Empty)
+        frm.mnuXmlListViewContextSend.PerformClick()
+        Pump()
+        Assert.Equal("", txtTarget.Text)
+        Assert.Equal("mine", Clipboard.GetText())
         txtTarget.FindForm().Close()
     End Sub
 

@@ -8,7 +8,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub IniFileWritesReadsAndDeletesKeysAndSections()
         Dim strFile As String = Path.Combine(Path.GetTempPath(), "hc_ini_test.ini")
-        File.WriteAllText(strFile, "; header" & vbLf & "[Main]" & vbLf & "A=1" & vbLf & ";B=2" & vbLf & "[Other]" & vbLf & "C=3" & vbLf)
+        File.WriteAllText(strFile, "; header" & vbLf & "[Main]" & vbLf & "A=1" & vbLf & ";B=2" & vbLf & "S='" & vbLf & "[Other]" & vbLf & "C=3" & vbLf)
         Try
             Dim ini As New IniFile(strFile)
             ini.Read(strFile)
@@ -17,6 +17,8 @@ Public Class SettingsTests
             Assert.True(ini.GetKey("Main", "B").Commented)
             Assert.Equal("x", ini.ReadKey("Main", "Z", "x"))
             Assert.Equal("x", ini.ReadKey("None", "A", "x"))
+            ' A lone quote is no pair of quotes.
+            Assert.Equal("'", ini.ReadKey("Main", "S", "x"))
 
             ini.WriteKey("Main", "A", " padded ")
             ini.WriteKey("Main", "Q", """quoted""")
@@ -34,6 +36,12 @@ Public Class SettingsTests
             Assert.Null(ini2.GetKey("Main", "B"))
             Assert.Null(ini2.GetKey("Main", "Empty"))
             Assert.Equal({"Main", "New"}, ini2.SectionNames)
+
+            ' Numeric section names sort by value, whatever their size.
+            ini2.WriteKey("20000000000", "K", "1")
+            ini2.WriteKey("3", "K", "1")
+            ini2.Sort(IniFile.SortOption.SortSectionNamesOnly, IniFile.SortOrder.Ascending)
+            Assert.Equal({"3", "20000000000"}, ini2.SectionNames.Where(Function(s) IsNumeric(s)))
             Assert.StartsWith("; header", File.ReadAllText(strFile).TrimStart(ChrW(&HFEFF)))
         Finally
             File.Delete(strFile)

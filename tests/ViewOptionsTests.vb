@@ -70,6 +70,9 @@ Public Class ViewOptionsTests
         dlg.cmdClearList.PerformClick()
         Assert.Empty(New cysarex.Settings(Folder & "Settings.ini", Common.gstrApplicationTitle).ReadSearchList())
         Global.ts.My.MyProject.Forms.frmSearch = Nothing
+
+        ' A search that selects nothing still finds.
+        Assert.Equal(XmlTreeView.SearchResult.Found, frm.tvTreeView1.FindText("hello", New ProgramXmlElementNames().Title, False, True))
     End Sub
 
     <Fact>
@@ -113,6 +116,8 @@ Public Class ViewOptionsTests
     <Fact>
     Public Sub OptionsOkWritesAndRemovesTheStartupRunValue()
         Dim frm As frmMain = StartMainWindow()
+        frm.lvListView1.SelectedItems.Clear()
+        frm.lvListView1.Items(2).Selected = True ' "Regards", selected again once the list is rebuilt
         OnDialog("frmOptions", Sub(f)
                                    Dim o As frmOptions = DirectCast(f, frmOptions)
                                    o.chkStartWithWindows.Checked = True
@@ -134,6 +139,7 @@ Public Class ViewOptionsTests
         Assert.Equal(New Font(FontFamily.GenericSansSerif, 12, FontStyle.Bold), frm.lvListView1.Font)
         Assert.Contains("StartWithWindows=1", SavedSettings())
         Assert.Contains("IconSize=3", SavedSettings())
+        Assert.Equal({"Regards"}, frm.lvListView1.SelectedItems.Cast(Of ListViewItem)().Select(Function(i) i.Text))
 
         OnDialog("frmOptions", Sub(f)
                                    DirectCast(f, frmOptions).chkStartWithWindows.Checked = False
