@@ -296,8 +296,12 @@ Public Class IniFile
         'should be handled by the program.
 
       Finally
-        ' A write that failed leaves the file open otherwise.
-        If swt IsNot Nothing Then swt.Close()
+        ' A write that failed leaves the file open otherwise. Closing can fail the same way, and
+        ' is then dropped like the write error.
+        Try
+          If swt IsNot Nothing Then swt.Close()
+        Catch
+        End Try
       End Try
 
     End If
