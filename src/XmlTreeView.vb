@@ -948,7 +948,6 @@ Public Class XmlTreeView
             eReturn = SearchResult.Found
             'select founded item
             If blnSelectFounded Then
-
                Me.ReselectTreeNode(GetLinkedTreeNode(mSearchResultList(mintSearchIndex).ParentNode))
                mlvTargetXmlListView.SelectItem(mSearchResultList(mintSearchIndex))
             End If
