@@ -16,10 +16,8 @@ Public Class OutsideTests
 
     <Fact>
     Public Sub CommandLineOpensFileWithItsPassword()
-        Dim strFile As String = Path.GetTempPath() & "ts-cmdline.ftdf"
-        Dim frm As frmMain = StartMainWindow()
-        frm.tvTreeView1.SaveAs(strFile, "secret", XmlTreeView.EncryptionType.Binary)
-        frm.mnuFileExit.PerformClick()
+        Dim strFile As String = SampleSavedWithPassword("ts-cmdline.ftdf")
+        Dim frm As frmMain
         ' Were /p= lost, the password dialog would wait for ever: it is cancelled, and the test fails.
         Dim tmrCancel As New Timer With {.Interval = 100, .Enabled = True}
         AddHandler tmrCancel.Tick, Sub() Application.OpenForms.OfType(Of frmEnterPassword)().ToList().ForEach(Sub(f) f.Close())
@@ -41,10 +39,8 @@ Public Class OutsideTests
 
     <Fact>
     Public Sub CommandLineSwitchesTrayAndWrongPassword()
-        Dim strFile As String = Path.GetTempPath() & "ts-cmdline2.ftdf"
-        Dim frm As frmMain = StartMainWindow()
-        frm.tvTreeView1.SaveAs(strFile, "secret", XmlTreeView.EncryptionType.Binary)
-        frm.mnuFileExit.PerformClick()
+        Dim strFile As String = SampleSavedWithPassword("ts-cmdline2.ftdf")
+        Dim frm As frmMain
         Try
             ' /s: hidden in the tray with the file loaded; the tray's Open shows it.
             SetCommandLine("/s")
@@ -310,6 +306,18 @@ Public Class OutsideTests
     ''' The command line that frmMain_Load reads from My.Application.CommandLineArgs, set as
     ''' WindowsFormsApplicationBase.Run sets it from the real one; none gives the real one back.
     ''' </summary>
+    ''' <summary>
+    ''' The started program's document saved with the password "secret" as strName in the temp
+    ''' folder; the program is then closed.
+    ''' </summary>
+    Private Shared Function SampleSavedWithPassword(ByVal strName As String) As String
+        Dim strFile As String = Path.GetTempPath() & strName
+        Dim frm As frmMain = StartMainWindow()
+        frm.tvTreeView1.SaveAs(strFile, "secret", XmlTreeView.EncryptionType.Binary)
+        frm.mnuFileExit.PerformClick()
+        Return strFile
+    End Function
+
     Private Shared Sub SetCommandLine(ParamArray astrArgs As String())
         Dim app As Object = Global.ts.My.MyProject.Application
         app.GetType().GetProperty("InternalCommandLine", BindingFlags.Instance Or BindingFlags.NonPublic) _
