@@ -1,9 +1,4 @@
 Imports System.IO
-Imports WinFormDragDropEffects = System.Windows.Forms.DragDropEffects
-Imports WinFormEventArgs = System.EventArgs
-Imports WinFormTreeNode = System.Windows.Forms.TreeNode
-Imports WinFormXmlNode = System.Xml.XmlNode
-Imports IO = System.IO
 Imports System.Collections.ObjectModel
 Imports System.Xml
 
@@ -12,8 +7,8 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub RenameFolder(ByVal xNode As WinFormXmlNode)
-        Dim xNode2 As WinFormTreeNode
+    Private Sub RenameFolder(ByVal xNode As XmlNode)
+        Dim xNode2 As TreeNode
 
         xNode2 = tvTreeView1.GetLinkedTreeNode(xNode)
 
@@ -62,12 +57,12 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub RenameItem()
         Dim dlgAddItem As frmAddItem
-        Dim xNode As WinFormXmlNode
+        Dim xNode As XmlNode
         Dim strShortcut As String ' a copy of the new shortcut value
 
         dlgAddItem = New frmAddItem()
 
-        xNode = CType(lvListView1.SelectedItem.Tag, WinFormXmlNode)
+        xNode = CType(lvListView1.SelectedItem.Tag, XmlNode)
 
         dlgAddItem.txtTitle.SetText(lvListView1.SelectedItem.Text)
         dlgAddItem.txtShortcut.SetText(lvListView1.SelectedItem.SubItems(1).Text)
@@ -135,11 +130,11 @@ Partial Public Class frmMain
     ''' value leaves the node's current colour. The font is applied whatever
     ''' ApplyTreeIndividualColors says.
     ''' </summary>
-    Private Sub SetNodeColorAndFont(ByVal tvnNode As WinFormTreeNode)
+    Private Sub SetNodeColorAndFont(ByVal tvnNode As TreeNode)
         Dim strTemp As String
-        Dim xNode As WinFormXmlNode
+        Dim xNode As XmlNode
 
-        xNode = CType(tvnNode.Tag, WinFormXmlNode)
+        xNode = CType(tvnNode.Tag, XmlNode)
 
         If gSettings.ApplyTreeIndividualColors <> "0" Then
             Dim strForeColor, strBackColor As String
@@ -164,7 +159,7 @@ Partial Public Class frmMain
         End If
 
     End Sub
-    Private Sub SetFolderItemColorAndFont(ByVal tvnNode As WinFormTreeNode)
+    Private Sub SetFolderItemColorAndFont(ByVal tvnNode As TreeNode)
         Dim lvItem As ListViewItem
 
         ' Folder list items use the tree node's Name as key. The indexer returns Nothing when the
@@ -364,7 +359,7 @@ Partial Public Class frmMain
 
     End Function
 
-    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As WinFormEventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         InitProgramSettings()
 
         ' The window starts transparent and far off-screen so it is never seen at its default
@@ -408,7 +403,7 @@ Partial Public Class frmMain
 
         SetMeTitle()
     End Sub
-    Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As WinFormEventArgs) Handles MyBase.Shown
+    Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
 
         If mblnRunOnSystemTray Then ' hide the program if started from the startup programs list of MS Windows
             Me.Hide()
@@ -504,8 +499,8 @@ Partial Public Class frmMain
                 txtDescription.BackColor = lvListView1.BackColor
             Else
                 ' The font is set before the text is loaded into the box.
-                SetTextFont(tvTreeView1.GetXmlValue(CType(lvListView1.SelectedItem.Tag, WinFormXmlNode), mcXmlData.Font2)) ' set the font for the text box
-                txtDescription.SetText(tvTreeView1.GetXmlValue(CType(lvListView1.SelectedItem.Tag, WinFormXmlNode), mcXmlData.Text))
+                SetTextFont(tvTreeView1.GetXmlValue(CType(lvListView1.SelectedItem.Tag, XmlNode), mcXmlData.Font2)) ' set the font for the text box
+                txtDescription.SetText(tvTreeView1.GetXmlValue(CType(lvListView1.SelectedItem.Tag, XmlNode), mcXmlData.Text))
                 txtDescription.ReadOnly = False
             End If
 
@@ -514,9 +509,9 @@ Partial Public Class frmMain
 
         ' enable/disable the repeat button
         mnuEditRepeat.Enabled = False ' disable first then reanable 
-        Dim xNode As WinFormXmlNode
+        Dim xNode As XmlNode
 
-        xNode = CType(lvListView1.SelectedItem?.Tag, WinFormXmlNode)
+        xNode = CType(lvListView1.SelectedItem?.Tag, XmlNode)
 
         If xNode IsNot Nothing Then
             If mcXmlData.IsItemElement(lvListView1.SelectedItem) Then
@@ -536,13 +531,13 @@ Partial Public Class frmMain
 
         Dim strTemp As String
         Dim lvItem As ListViewItem
-        Dim xNode As WinFormXmlNode
+        Dim xNode As XmlNode
 
         lvListView1.BeginUpdate()
 
         For Each lvItem In lvListView1.Items
 
-            xNode = CType(lvItem.Tag, WinFormXmlNode)
+            xNode = CType(lvItem.Tag, XmlNode)
 
             If gSettings.ApplyListIndividualColors <> "0" Then
                 ' get ForeColor
@@ -666,9 +661,9 @@ Partial Public Class frmMain
 
         ' Only file drops are accepted, shown as a copy; any other data is refused.
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
-            e.Effect = WinFormDragDropEffects.Copy
+            e.Effect = DragDropEffects.Copy
         Else
-            e.Effect = WinFormDragDropEffects.None
+            e.Effect = DragDropEffects.None
         End If
     End Sub
     ''' <summary>
@@ -677,7 +672,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub TextBox1_TextChanged(ByVal sender As Object, _
                         ByVal e As EventArgs) Handles txtDescription.TextChanged
-        tvTreeView1.SetXmlValue(CType(lvListView1.SelectedItem?.Tag, WinFormXmlNode), mcXmlData.Text, txtDescription.Text)
+        tvTreeView1.SetXmlValue(CType(lvListView1.SelectedItem?.Tag, XmlNode), mcXmlData.Text, txtDescription.Text)
     End Sub
     ' *********************************************************************************************************************************
 
@@ -789,11 +784,11 @@ Partial Public Class frmMain
         dlgAddFolder.TopMost = Me.TopMost
 
         If dlgAddFolder.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Dim xNode2 As WinFormTreeNode
-            Dim xNode As WinFormXmlNode
+            Dim xNode2 As TreeNode
+            Dim xNode As XmlNode
 
             xNode2 = tvTreeView1.AddFolder(dlgAddFolder.txtTitle.Text)
-            xNode = CType(xNode2.Tag, WinFormXmlNode)
+            xNode = CType(xNode2.Tag, XmlNode)
 
             tvTreeView1.SetXmlValue(xNode, mcXmlData.Title, dlgAddFolder.txtTitle.Text)
             tvTreeView1.SetXmlValue(xNode, mcXmlData.ForeColor, dlgAddFolder.ForeColorField)

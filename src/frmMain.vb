@@ -2,16 +2,6 @@ Imports System.ComponentModel
 Imports System.Security.Cryptography
 Imports System.Threading
 
-Imports ts.files
-Imports ts.forms
-Imports ts.lib
-Imports ts.lib.Tools
-Imports ts.modules
-Imports ts.modules.hotkeys
-Imports ts.update
-Imports ts.xml
-
-
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
