@@ -11,19 +11,16 @@ Public Class XmlListView
     Const mstrAscending As String = "˄ "
     Const mstrDescending As String = "˅ "
 
-    'XmlListView.OwnerTreeNode
     Friend OwnerTreeNode As TreeNode
 
-    Private mlviSelectedItem As ListViewItem 'XmlListView.SelectedItem
+    Private mlviSelectedItem As ListViewItem
 
-    'XmlListView.SortColumn
     Private mintOldCurrentSortIndex As Integer = -1
     Private mintCurrentSortIndex As Integer = 0
-    Private mintCurrentSortOrder As System.Windows.Forms.SortOrder = System.Windows.Forms.SortOrder.Ascending
-    Private mintCurrentSortType As SortType = SortType.Alphabetically
+    Private meCurrentSortOrder As System.Windows.Forms.SortOrder = System.Windows.Forms.SortOrder.Ascending
+    Private meCurrentSortType As SortType = SortType.Alphabetically
     Private mblnSorted As Boolean
 
-    'XmlListView.TargetXmlTreeView
     Private mtvTargetXmlTreeView As XmlTreeView
 
     Private Class AlphabeticallySorter
@@ -163,13 +160,13 @@ Public Class XmlListView
         Me.HideSelection = False
     End Sub
 
-    Public ReadOnly Property SelectedItem() As ListViewItem 'XmlListView.SelectedItem
+    Public ReadOnly Property SelectedItem() As ListViewItem
         Get
             Return mlviSelectedItem
         End Get
     End Property
 
-    Public Sub AddColumn(ByVal intCount As Integer) 'XmlListView.AddColumn2
+    Public Sub AddColumn(ByVal intCount As Integer)
         Dim lch As System.Windows.Forms.ColumnHeader
         For i As Integer = 1 To intCount
             lch = New System.Windows.Forms.ColumnHeader
@@ -180,7 +177,7 @@ Public Class XmlListView
         Next i
     End Sub
 
-    Public Sub AddColumn(ByVal strText() As String) 'XmlListView.AddColumn
+    Public Sub AddColumn(ByVal strText() As String)
         Dim lch As System.Windows.Forms.ColumnHeader
         For i As Integer = 0 To strText.Length - 1
             lch = New System.Windows.Forms.ColumnHeader
@@ -252,14 +249,14 @@ Public Class XmlListView
         End Set
     End Property
 
-    Public Function AddItem(ByVal aItemDetails() As String) As ListViewItem 'XmlListView.AddItem
+    Public Function AddItem(ByVal aItemDetails() As String) As ListViewItem
         Dim lvi As ListViewItem
         lvi = New ListViewItem(aItemDetails)
         Me.Items.Add(lvi)
         Return lvi
     End Function
 
-    Public Function AddItem(ByVal aItemDetails() As String, ByVal strItemName As String) As ListViewItem 'XmlListView.AddItem3
+    Public Function AddItem(ByVal aItemDetails() As String, ByVal strItemName As String) As ListViewItem
         Dim lvi As ListViewItem
         lvi = New ListViewItem(aItemDetails)
         lvi.Name = strItemName
@@ -267,7 +264,7 @@ Public Class XmlListView
         Return lvi
     End Function
 
-    Public Function AddItem(ByVal aItemDetails() As String, ByVal strItemName As String, ByVal strImageKey As String) As ListViewItem 'XmlListView.AddItem5
+    Public Function AddItem(ByVal aItemDetails() As String, ByVal strItemName As String, ByVal strImageKey As String) As ListViewItem
         Dim lvi As ListViewItem
         lvi = New ListViewItem(aItemDetails)
         lvi.Name = strItemName
@@ -276,7 +273,7 @@ Public Class XmlListView
         Return lvi
     End Function
 
-    Public Function AddItem(ByVal aItemDetails() As String, ByVal objTag As Object) As ListViewItem 'XmlListView.AddItem4
+    Public Function AddItem(ByVal aItemDetails() As String, ByVal objTag As Object) As ListViewItem
         Dim lvi As ListViewItem
         lvi = New ListViewItem(aItemDetails)
         lvi.Tag = objTag
@@ -284,7 +281,7 @@ Public Class XmlListView
         Return lvi
     End Function
 
-    Public Function AddItem(ByVal strItemText As String, ByVal strItemName As String) As ListViewItem 'XmlListView.AddItem2
+    Public Function AddItem(ByVal strItemText As String, ByVal strItemName As String) As ListViewItem
         Dim lvi As ListViewItem
         ' At least one column must exist. With none, the array is empty and index 0 throws. Cells
         ' after the first start without text.
@@ -296,7 +293,7 @@ Public Class XmlListView
         Return lvi
     End Function
 
-    Public Function AddItem(ByVal strItemText As String, ByVal strItemName As String, ByVal strImageKey As String) As ListViewItem 'XmlListView.AddItem6
+    Public Function AddItem(ByVal strItemText As String, ByVal strItemName As String, ByVal strImageKey As String) As ListViewItem
         Dim lvi As ListViewItem
         Dim astrItemDetails(Me.Columns.Count - 1) As String
         astrItemDetails(0) = strItemText
@@ -307,7 +304,7 @@ Public Class XmlListView
         Return lvi
     End Function
 
-    Public Function AddItem(ByVal strItemText As String, ByVal objTag As Object) As ListViewItem 'XmlListView.AddItem7
+    Public Function AddItem(ByVal strItemText As String, ByVal objTag As Object) As ListViewItem
         Dim lvi As ListViewItem
         Dim astrItemDetails(Me.Columns.Count - 1) As String
         astrItemDetails(0) = strItemText
@@ -323,21 +320,21 @@ Public Class XmlListView
         Get
             ' The format is "index|order|type", with enums as integers. For example, "2|2|1" means
             ' column 2, Descending, Numerically.
-            Return mintCurrentSortIndex & "|" & mintCurrentSortOrder & "|" & mintCurrentSortType
+            Return mintCurrentSortIndex & "|" & meCurrentSortOrder & "|" & meCurrentSortType
         End Get
         Set(ByVal value As String)
             ' This only stores the values, and a later SortColumn() applies them. Fewer than three
             ' parts, or non-numeric parts, throw.
             Dim strData() As String = value.Split(CChar("|"))
             mintCurrentSortIndex = CInt(strData(0))
-            mintCurrentSortOrder = CType(CInt(strData(1)), Windows.Forms.SortOrder)
-            mintCurrentSortType = CType(CInt(strData(2)), SortType)
+            meCurrentSortOrder = CType(CInt(strData(1)), Windows.Forms.SortOrder)
+            meCurrentSortType = CType(CInt(strData(2)), SortType)
         End Set
     End Property
 
 
     Public Sub SortColumn()
-        SortColumn(mintCurrentSortIndex, mintCurrentSortOrder, mintCurrentSortType)
+        SortColumn(mintCurrentSortIndex, meCurrentSortOrder, meCurrentSortType)
     End Sub
 
     Public Sub SortColumn(ByVal strSortInfo As String)
@@ -347,11 +344,11 @@ Public Class XmlListView
 
 
     Public Sub SortColumn(ByVal eSortOrder As System.Windows.Forms.SortOrder)
-        SortColumn(mintCurrentSortIndex, eSortOrder, mintCurrentSortType)
+        SortColumn(mintCurrentSortIndex, eSortOrder, meCurrentSortType)
     End Sub
 
     Public Sub SortColumn(ByVal eSortType As SortType)
-        SortColumn(mintCurrentSortIndex, mintCurrentSortOrder, eSortType)
+        SortColumn(mintCurrentSortIndex, meCurrentSortOrder, eSortType)
     End Sub
 
     Public Sub SortColumn(ByVal intIndex As Integer, ByVal eSortOrder As Windows.Forms.SortOrder, ByVal eSortType As SortType)
@@ -372,16 +369,16 @@ Public Class XmlListView
         If mblnSorted = True Then
             mintOldCurrentSortIndex = intIndex
             mintCurrentSortIndex = intIndex
-            mintCurrentSortType = eSortType
-            mintCurrentSortOrder = eSortOrder
+            meCurrentSortType = eSortType
+            meCurrentSortOrder = eSortOrder
             If eSortType = SortType.Alphabetically Then
                 ' Assigning ListViewItemSorter sorts the list at once. Sorting needs
                 ' TargetXmlTreeView to be set.
-                Me.ListViewItemSorter = New AlphabeticallySorter(mintCurrentSortIndex, mintCurrentSortOrder, Me.TargetXmlTreeView.XmlData)
+                Me.ListViewItemSorter = New AlphabeticallySorter(mintCurrentSortIndex, meCurrentSortOrder, Me.TargetXmlTreeView.XmlData)
             ElseIf eSortType = SortType.Numerically Then
-                Me.ListViewItemSorter = New NumericallySorter(mintCurrentSortIndex, mintCurrentSortOrder, Me.TargetXmlTreeView.XmlData)
+                Me.ListViewItemSorter = New NumericallySorter(mintCurrentSortIndex, meCurrentSortOrder, Me.TargetXmlTreeView.XmlData)
             ElseIf eSortType = SortType.AutoDetect Then
-                Me.ListViewItemSorter = New AutoDetectSorter(mintCurrentSortIndex, mintCurrentSortOrder, Me.TargetXmlTreeView.XmlData)
+                Me.ListViewItemSorter = New AutoDetectSorter(mintCurrentSortIndex, meCurrentSortOrder, Me.TargetXmlTreeView.XmlData)
             End If
         End If
     End Sub
@@ -395,16 +392,16 @@ Public Class XmlListView
         'Is sorting needed
         If mblnSorted Then
             If e.Column = mintOldCurrentSortIndex Then
-                If mintCurrentSortOrder = System.Windows.Forms.SortOrder.Ascending Then
-                    mintCurrentSortOrder = System.Windows.Forms.SortOrder.Descending
+                If meCurrentSortOrder = System.Windows.Forms.SortOrder.Ascending Then
+                    meCurrentSortOrder = System.Windows.Forms.SortOrder.Descending
                 Else
-                    mintCurrentSortOrder = System.Windows.Forms.SortOrder.Ascending
+                    meCurrentSortOrder = System.Windows.Forms.SortOrder.Ascending
                 End If
             Else
                 mintOldCurrentSortIndex = e.Column
-                mintCurrentSortOrder = System.Windows.Forms.SortOrder.Ascending
+                meCurrentSortOrder = System.Windows.Forms.SortOrder.Ascending
             End If
-            SortColumn(e.Column, mintCurrentSortOrder, mintCurrentSortType)
+            SortColumn(e.Column, meCurrentSortOrder, meCurrentSortType)
         End If
     End Sub
 
@@ -416,7 +413,7 @@ Public Class XmlListView
 
 #End Region 'Sorting
 
-    Public Property TargetXmlTreeView() As XmlTreeView 'XmlListView.TargetXmlTreeView
+    Public Property TargetXmlTreeView() As XmlTreeView
         Get
             Return mtvTargetXmlTreeView
         End Get
@@ -425,7 +422,7 @@ Public Class XmlListView
         End Set
     End Property
 
-    Public Sub DeleteItem(ByVal lviItem As ListViewItem) 'XmlListView.DeleteItem
+    Public Sub DeleteItem(ByVal lviItem As ListViewItem)
         Dim xNode As System.Xml.XmlNode = CType(lviItem.Tag, System.Xml.XmlNode)
         ' Rows whose Tag is Nothing cannot be deleted and only beep.
         If xNode Is Nothing Then
@@ -447,7 +444,7 @@ Public Class XmlListView
         If Me.Items.Count > 0 Then Me.FocusedItem.Selected = True
     End Sub
 
-    Public Sub DeleteSelectedItems() 'XmlListView.DeleteSelectedItems
+    Public Sub DeleteSelectedItems()
         ' Rows to delete are copied first, because removing rows changes SelectedItems while it is
         ' being walked. Rows without a Tag are skipped.
         Dim listSelectedItems As New List(Of ListViewItem)
@@ -472,12 +469,12 @@ Public Class XmlListView
     ''' <summary>
     ''' The base handler only runs for items, so the double-click event is not raised for folders.
     ''' </summary>
-    Protected Overrides Sub OnMouseDoubleClick(ByVal e As System.Windows.Forms.MouseEventArgs) 'XmlListView.OnMouseDoubleClick
+    Protected Overrides Sub OnMouseDoubleClick(ByVal e As System.Windows.Forms.MouseEventArgs)
         Dim xNode As System.Xml.XmlNode = CType(Me.FocusedItem.Tag, System.Xml.XmlNode)
         'In a Treelistview, a listviewitem represents a folder if:
         If Me.TargetXmlTreeView.XmlData.IsFolderElement(Me.FocusedItem) Then
             'The functionality should be identical to double click on a treenode in the TreeView
-            Me.TargetXmlTreeView.ReselectTreeNode(Me.TargetXmlTreeView.GetLinkedTreeNode(CType(Me.FocusedItem.Tag, System.Xml.XmlNode)))
+            Me.TargetXmlTreeView.ReselectTreeNode(Me.TargetXmlTreeView.GetLinkedTreeNode(xNode))
 
             ' Count is used as a Boolean, so any row at all selects the first one after the folder
             ' opens.
@@ -512,7 +509,7 @@ Public Class XmlListView
         MyBase.OnAfterLabelEdit(e)
     End Sub
 
-    Friend Sub SelectItem(ByVal xNode As System.Xml.XmlNode) 'XmlListView.SelectItem2
+    Friend Sub SelectItem(ByVal xNode As System.Xml.XmlNode)
         ' The existing selection is cleared so that only the matching row ends up selected.
         For Each lvi As ListViewItem In Me.SelectedItems
             lvi.Selected = False
@@ -567,8 +564,8 @@ Public Class XmlListView
                 Dim lvi As ListViewItem
                 ' drgevent.X and drgevent.Y are screen coordinates, so they must be converted
                 ' before GetItemAt.
-                Dim screenPoint As System.Drawing.Point = Me.PointToClient(New System.Drawing.Point(drgevent.X, drgevent.Y))
-                lvi = Me.GetItemAt(screenPoint.X, screenPoint.Y)
+                Dim clientPoint As System.Drawing.Point = Me.PointToClient(New System.Drawing.Point(drgevent.X, drgevent.Y))
+                lvi = Me.GetItemAt(clientPoint.X, clientPoint.Y)
                 ' A drop needs a row under the cursor that is not the dragged row and not the
                 ' go-to-parent row.
                 If lvi Is Nothing Then
@@ -603,43 +600,43 @@ Public Class XmlListView
                 'Retrieve the client coodinates of the mouse pointer.
                 Dim targetPoint As System.Drawing.Point = Me.PointToClient(New System.Drawing.Point(drgevent.X, drgevent.Y))
                 'Retrieve the item above the drop location.
-                Dim targetTreeIem As ListViewItem = Me.GetItemAt(targetPoint.X, targetPoint.Y)
+                Dim lviTarget As ListViewItem = Me.GetItemAt(targetPoint.X, targetPoint.Y)
                 If drgevent.Data.GetDataPresent(GetType(ListViewItem).ToString(), True) Then
                     ' Retrieve the ListViewItem from the DataObject and
                     ' cast it to a ListViewItem object.
                     Dim lviSource As ListViewItem = CType(drgevent.Data.GetData(GetType(ListViewItem)), ListViewItem)
                     'Make sure TreelistViewItem differs from the targetTreelistViewItem
-                    If Not lviSource Is Nothing AndAlso Not targetTreeIem Is Nothing AndAlso Not lviSource.Equals(targetTreeIem) Then
+                    If Not lviSource Is Nothing AndAlso Not lviTarget Is Nothing AndAlso Not lviSource.Equals(lviTarget) Then
                         Me.BeginUpdate()
                         ' Only three drops change anything: an item onto an item reorders rows, an
                         ' item onto a folder moves it into that folder, and a folder onto a folder
                         ' moves the tree node. A folder dropped onto an item does nothing.
-                        If Me.TargetXmlTreeView.XmlData.IsItemElement(lviSource) AndAlso Me.TargetXmlTreeView.XmlData.IsItemElement(targetTreeIem) Then
+                        If Me.TargetXmlTreeView.XmlData.IsItemElement(lviSource) AndAlso Me.TargetXmlTreeView.XmlData.IsItemElement(lviTarget) Then
 
                             For Each lvi As ListViewItem In Me.SelectedItems
                                 ' After Remove, the target's place is asked again, so the row
                                 ' always lands just before the target. For rows A B C D, dropping
                                 ' A on C gives B A C D, and dropping D on B gives A D B C. IndexOf
                                 ' is asked, as Mono's Index keeps the old position until EndUpdate.
-                                If lvi.Index < targetTreeIem.Index Then
+                                If lvi.Index < lviTarget.Index Then
                                     Me.Items.Remove(lvi)
-                                    Me.Items.Insert(Me.Items.IndexOf(targetTreeIem), lvi).Focused = True
-                                    Me.TargetXmlTreeView.MoveXmlNodeUp(CType(lvi.Tag, System.Xml.XmlNode), CType(targetTreeIem.Tag, System.Xml.XmlNode))
-                                ElseIf lvi.Index > targetTreeIem.Index Then
+                                    Me.Items.Insert(Me.Items.IndexOf(lviTarget), lvi).Focused = True
+                                    Me.TargetXmlTreeView.MoveXmlNodeUp(CType(lvi.Tag, System.Xml.XmlNode), CType(lviTarget.Tag, System.Xml.XmlNode))
+                                ElseIf lvi.Index > lviTarget.Index Then
                                     Me.Items.Remove(lvi)
-                                    Me.Items.Insert(targetTreeIem.Index, lvi).Focused = True
-                                    Me.TargetXmlTreeView.MoveXmlNodeUp(CType(lvi.Tag, System.Xml.XmlNode), CType(targetTreeIem.Tag, System.Xml.XmlNode))
+                                    Me.Items.Insert(lviTarget.Index, lvi).Focused = True
+                                    Me.TargetXmlTreeView.MoveXmlNodeUp(CType(lvi.Tag, System.Xml.XmlNode), CType(lviTarget.Tag, System.Xml.XmlNode))
                                 End If
                             Next lvi
-                        ElseIf Me.TargetXmlTreeView.XmlData.IsItemElement(lviSource) AndAlso Me.TargetXmlTreeView.XmlData.IsFolderElement(targetTreeIem) Then
+                        ElseIf Me.TargetXmlTreeView.XmlData.IsItemElement(lviSource) AndAlso Me.TargetXmlTreeView.XmlData.IsFolderElement(lviTarget) Then
                             For Each lvi As ListViewItem In Me.SelectedItems
                                 Me.Items.Remove(lvi)
-                                Me.TargetXmlTreeView.MoveXmlElement(CType(lvi.Tag, System.Xml.XmlNode), CType(targetTreeIem.Tag, System.Xml.XmlNode))
+                                Me.TargetXmlTreeView.MoveXmlElement(CType(lvi.Tag, System.Xml.XmlNode), CType(lviTarget.Tag, System.Xml.XmlNode))
                             Next
-                        ElseIf Me.TargetXmlTreeView.XmlData.IsFolderElement(lviSource) AndAlso Me.TargetXmlTreeView.XmlData.IsFolderElement(targetTreeIem) Then
+                        ElseIf Me.TargetXmlTreeView.XmlData.IsFolderElement(lviSource) AndAlso Me.TargetXmlTreeView.XmlData.IsFolderElement(lviTarget) Then
                             For Each lvi As ListViewItem In Me.SelectedItems
                                 Me.Items.Remove(lvi)
-                                Me.TargetXmlTreeView.MoveNodeTo(Me.TargetXmlTreeView.GetLinkedTreeNode(CType(lvi.Tag, System.Xml.XmlNode)), Me.TargetXmlTreeView.GetLinkedTreeNode(CType(targetTreeIem.Tag, System.Xml.XmlNode)))
+                                Me.TargetXmlTreeView.MoveNodeTo(Me.TargetXmlTreeView.GetLinkedTreeNode(CType(lvi.Tag, System.Xml.XmlNode)), Me.TargetXmlTreeView.GetLinkedTreeNode(CType(lviTarget.Tag, System.Xml.XmlNode)))
                             Next
                         End If
                         Me.EndUpdate()
@@ -652,17 +649,17 @@ Public Class XmlListView
                         ' Dropping on empty space or on an item puts the node into OwnerTreeNode.
                         ' Then the row whose Name matches the node is found again after the
                         ' reselect and selected.
-                        If targetTreeIem Is Nothing OrElse Me.TargetXmlTreeView.XmlData.IsItemElement(targetTreeIem) Then
+                        If lviTarget Is Nothing OrElse Me.TargetXmlTreeView.XmlData.IsItemElement(lviTarget) Then
                             Me.TargetXmlTreeView.MoveNodeTo(tvnMovedNode, Me.OwnerTreeNode)
                             Me.TargetXmlTreeView.ReselectTreeNode(Me.OwnerTreeNode)
                             Dim lvis() As ListViewItem = Me.Items.Find(tvnMovedNode.Name, False)
                             If lvis.Length > 0 Then
                                 SelectItem(CType(lvis(0).Tag, System.Xml.XmlNode))
                             End If
-                        ElseIf Me.TargetXmlTreeView.XmlData.IsFolderElement(targetTreeIem) Then
+                        ElseIf Me.TargetXmlTreeView.XmlData.IsFolderElement(lviTarget) Then
                             Beep()
-                            Me.TargetXmlTreeView.MoveNodeTo(tvnMovedNode, Me.TargetXmlTreeView.GetLinkedTreeNode(CType(targetTreeIem.Tag, System.Xml.XmlNode)))
-                            SelectItem(CType(targetTreeIem.Tag, System.Xml.XmlNode))
+                            Me.TargetXmlTreeView.MoveNodeTo(tvnMovedNode, Me.TargetXmlTreeView.GetLinkedTreeNode(CType(lviTarget.Tag, System.Xml.XmlNode)))
+                            SelectItem(CType(lviTarget.Tag, System.Xml.XmlNode))
                         End If
                         ' The moved tree node may still have a row here. Its Tag is matched by
                         ' Equals against the node's Tag. Exit For is needed because removing a row
@@ -681,8 +678,7 @@ Public Class XmlListView
         Catch ex As Exception
             ' Exceptions are handed to cFunc.BuildErrorReport and not rethrown, so a failed drop
             ' never reaches the caller.
-            Dim strItemInfo() As String = {Me.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, ex.StackTrace}
-            cFunc.BuildErrorReport(strItemInfo)
+            cFunc.BuildErrorReport(New String() {Me.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, ex.StackTrace})
         Finally
             ' Painting resumes even when an exception is thrown after BeginUpdate.
             Me.EndUpdate()
@@ -745,7 +741,7 @@ Public Class XmlListView
         MyBase.OnItemSelectionChanged(e)
     End Sub
 
-    Public Sub MoveItemUp(ByVal lviItemToMove As ListViewItem) 'XmlListView.MoveItemUp
+    Public Sub MoveItemUp(ByVal lviItemToMove As ListViewItem)
         'Goto the parent of xmlelement
         If Me.TargetXmlTreeView.XmlData.IsGoToParenItem(lviItemToMove) Then
             Beep()
@@ -776,7 +772,7 @@ Public Class XmlListView
         End If
     End Sub
 
-    Public Sub MoveItemDown(ByVal lviItemToMove As ListViewItem) 'XmlListView.MoveItemDown
+    Public Sub MoveItemDown(ByVal lviItemToMove As ListViewItem)
         'Goto the parent of xmlelement
         If Me.TargetXmlTreeView.XmlData.IsGoToParenItem(lviItemToMove) Then
             Beep()
@@ -806,7 +802,7 @@ Public Class XmlListView
         End If
     End Sub
 
-    Public Sub MoveItemTo(ByVal lviItemToMove As ListViewItem, ByVal tvnTargetNode As TreeNode) 'XmlListView.MoveItemTo
+    Public Sub MoveItemTo(ByVal lviItemToMove As ListViewItem, ByVal tvnTargetNode As TreeNode)
         Dim xNode As System.Xml.XmlNode = CType(lviItemToMove.Tag, System.Xml.XmlNode)
         If xNode Is Nothing Then
             Beep()

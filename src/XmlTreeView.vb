@@ -918,10 +918,10 @@ Public Class XmlTreeView
          If mSearchResultList Is Nothing Then mSearchResultList = New List(Of XmlNode)
          mSearchResultList.Clear()
 
-         Dim strText1 As String
+         Dim strValue As String
          For i As Integer = 0 To xNodeList.Count - 1
-            strText1 = GetXmlValue(xNodeList.Item(i), strElementName)
-            If strText1 <> String.Empty AndAlso (strText1.IndexOf(strText, StringComparison.CurrentCultureIgnoreCase) <> -1) Then
+            strValue = GetXmlValue(xNodeList.Item(i), strElementName)
+            If strValue <> String.Empty AndAlso (strValue.IndexOf(strText, StringComparison.CurrentCultureIgnoreCase) <> -1) Then
                'we found a result! :)
                mSearchResultList.Add(xNodeList.Item(i))
             End If
@@ -960,7 +960,7 @@ Public Class XmlTreeView
    Public Function FindElement(ByVal strText As String, ByVal strElementName As String, ByVal blnCaseSensitive As Boolean) As XmlNode
       Dim xReturn As XmlNode = Nothing
       Dim xNodeList As XmlNodeList
-      Dim strText1 As String
+      Dim strValue As String
 
       'Finds specific element with ot without any regards to tree structure
       xNodeList = mXmlDocument.SelectNodes("//*[@" & strElementName & "]")
@@ -970,14 +970,14 @@ Public Class XmlTreeView
       ' The loop does not stop at a match, so when several elements match, the last one in
       ' document order is returned.
       For i As Integer = 0 To xNodeList.Count - 1
-         strText1 = GetXmlValue(xNodeList.Item(i), strElementName)
+         strValue = GetXmlValue(xNodeList.Item(i), strElementName)
 
          If blnCaseSensitive Then 'case sensitive
-            If strText = strText1 Then
+            If strText = strValue Then
                xReturn = xNodeList.Item(i)
             End If
          Else 'case insensitive
-            If strText = strText1.ToLower Then
+            If strText = strValue.ToLower Then
                xReturn = xNodeList.Item(i)
             End If
          End If
@@ -1094,11 +1094,11 @@ Public Class XmlTreeView
 
             Try
                If lv.SelectedItems.Count > 0 Then
-                  Dim lvVis() As ListViewItem
-                  ReDim lvVis(lv.SelectedItems.Count - 1)
+                  Dim lvis() As ListViewItem
+                  ReDim lvis(lv.SelectedItems.Count - 1)
                   ' The selection is copied first because removing list items below changes
                   ' SelectedItems while the loop is running.
-                  lv.SelectedItems.CopyTo(lvVis, 0)
+                  lv.SelectedItems.CopyTo(lvis, 0)
 
                   lv.BeginUpdate()
 
@@ -1106,25 +1106,25 @@ Public Class XmlTreeView
                   Dim intTemp As Integer
                   xTargetNode = Me.SelectedNode.Tag
 
-                  For intTemp = 0 To lvVis.Length - 1
-                     If mcXmlData.IsFolderElement(lvVis(intTemp)) Then
+                  For intTemp = 0 To lvis.Length - 1
+                     If mcXmlData.IsFolderElement(lvis(intTemp)) Then
                         ' Folders move through MoveNodeTo and leave the list only if the move
                         ' succeeded. Items are appended to the target folder's XML node.
-                        If Me.MoveNodeTo(GetLinkedTreeNode(CType(lvVis(intTemp).Tag, XmlNode)), Me.SelectedNode) Then
+                        If Me.MoveNodeTo(GetLinkedTreeNode(CType(lvis(intTemp).Tag, XmlNode)), Me.SelectedNode) Then
                            'moves node
-                           lvVis(intTemp).Remove()
+                           lvis(intTemp).Remove()
 
                            Me.Changed = True
                         End If
-                     ElseIf mcXmlData.IsItemElement(lvVis(intTemp)) Then
+                     ElseIf mcXmlData.IsItemElement(lvis(intTemp)) Then
                         If Me.SelectedNode Is Nothing Then
                            'root not selected - do nothing
                         Else
                            'move item
-                           Me.MoveXmlElement(CType(lvVis(intTemp).Tag, XmlNode), xTargetNode)
+                           Me.MoveXmlElement(CType(lvis(intTemp).Tag, XmlNode), xTargetNode)
 
                            'moves node
-                           lvVis(intTemp).Remove()
+                           lvis(intTemp).Remove()
 
                            Me.Changed = True
                         End If
@@ -1375,16 +1375,16 @@ Public Class XmlTreeView
    End Function
 
    Public Function GetLinkedTreeNode(ByVal xNode As XmlNode) As TreeNode
-      Dim List As List(Of TreeNode) = New List(Of TreeNode)
+      Dim tvnNodes As List(Of TreeNode) = New List(Of TreeNode)
       Dim tvn As TreeNode
 
       For Each tvn In Nodes
-         List.Add(tvn)
-         GetAllChildren(tvn, List)
+         tvnNodes.Add(tvn)
+         GetAllChildren(tvn, tvnNodes)
       Next
 
       Dim tvnReturn As TreeNode = Nothing
-      For Each tvn In List
+      For Each tvn In tvnNodes
          ' Each call walks every tree node. Loops that call it once per folder cost time
          ' proportional to folders times nodes. Returns Nothing when no Tag matches.
          If tvn.Tag.Equals(xNode) Then
