@@ -294,14 +294,13 @@ Partial Public Class frmMain
         gSettings.Split1 = CStr(SplitContainer1.SplitterDistance)
         gSettings.Split2 = CStr(SplitContainer2.SplitterDistance)
 
-        ' The Char is turned into "1" or "0", the same strings the startup code compares against.
-        gSettings.ToolbarVisible = CStr(If(mnuViewToolbar.Checked, "1"c, "0"c))
-        gSettings.StatusbarVisible = CStr(If(mnuViewStatusbar.Checked, "1"c, "0"c))
-        gSettings.FoldersTreeVisible = CStr(If(mnuViewFoldersTree.Checked, "1"c, "0"c))
-        gSettings.AlwaysOnTop = CStr(If(mnuViewAlwaysOnTop.Checked, "1"c, "0"c))
-        gSettings.AlwaysVisible = CStr(If(mnuViewAlwaysVisible.Checked, "1"c, "0"c))
-        gSettings.SortedList = CStr(If(mnuViewSortedList.Checked, "1"c, "0"c))
-        gSettings.WordWrap = CStr(If(mnuViewWordWrap.Checked, "1"c, "0"c))
+        gSettings.ToolbarVisible = If(mnuViewToolbar.Checked, "1", "0")
+        gSettings.StatusbarVisible = If(mnuViewStatusbar.Checked, "1", "0")
+        gSettings.FoldersTreeVisible = If(mnuViewFoldersTree.Checked, "1", "0")
+        gSettings.AlwaysOnTop = If(mnuViewAlwaysOnTop.Checked, "1", "0")
+        gSettings.AlwaysVisible = If(mnuViewAlwaysVisible.Checked, "1", "0")
+        gSettings.SortedList = If(mnuViewSortedList.Checked, "1", "0")
+        gSettings.WordWrap = If(mnuViewWordWrap.Checked, "1", "0")
 
         gSettings.Save()
     End Sub
@@ -331,14 +330,14 @@ Partial Public Class frmMain
 
 
     Public Sub Find(ByVal strText As String, _
-                    ByVal intIndex As Int32)
+                    ByVal intArea As Int32)
         Dim strXmlElementName As String
 
-        ' An intIndex of 1 searches text, 2 searches titles, and any other value searches
+        ' An intArea of 1 searches text, 2 searches titles, and any other value searches
         ' shortcuts.
-        strXmlElementName = If(intIndex = 1, _
+        strXmlElementName = If(intArea = 1, _
                                mcXmlData.Text, _
-                               If(intIndex = 2, _
+                               If(intArea = 2, _
                                   mcXmlData.Title, _
                                   mcXmlData.Shortcut))
 
@@ -361,7 +360,7 @@ Partial Public Class frmMain
         Else
             ' Only text searches can be highlighted, because the description box shows the item's
             ' text. The first case-insensitive match is selected.
-            If intIndex = 1 Then
+            If intArea = 1 Then
                 Dim intPos As Integer = txtDescription.Text.IndexOf(strText, StringComparison.CurrentCultureIgnoreCase)
                 If intPos > -1 Then
                     txtDescription.Select(intPos, strText.Length)
@@ -424,7 +423,7 @@ Partial Public Class frmMain
     Private Sub SendText(ByVal blnBack As Boolean)
         If lvListView1.SelectedItem IsNot Nothing AndAlso Not mcXmlData.IsGoToParenItem(lvListView1.SelectedItem) Then
             Try
-                Dim frmsState As FormWindowState = Me.WindowState
+                Dim eWindowState As FormWindowState = Me.WindowState
 
                 Dim xndNode As System.Xml.XmlNode = DirectCast(lvListView1.SelectedItem.Tag, System.Xml.XmlNode)
 
@@ -449,7 +448,7 @@ Partial Public Class frmMain
                 ' Without blnBack the window stays minimized. With it, the window returns to its
                 ' state from before the send.
                 If blnBack Then
-                    Me.WindowState = frmsState
+                    Me.WindowState = eWindowState
                 End If
 
             Catch ex As Exception

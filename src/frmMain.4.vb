@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Collections.ObjectModel
 Imports System.Xml
 
@@ -8,13 +7,13 @@ Partial Public Class frmMain
 
 
     Private Sub RenameFolder(ByVal xNode As XmlNode)
-        Dim xNode2 As TreeNode
+        Dim tvnNode As TreeNode
 
-        xNode2 = tvTreeView1.GetLinkedTreeNode(xNode)
+        tvnNode = tvTreeView1.GetLinkedTreeNode(xNode)
 
         Dim dlgAddFolder As New frmAddFolder
         dlgAddFolder.Tag = "404"
-        dlgAddFolder.txtTitle.Text = xNode2.Text
+        dlgAddFolder.txtTitle.Text = tvnNode.Text
 
         ' Icon paths are stored in variable form, while the dialog works with real paths;
         ' ConvertRealPathToVariable turns them back before storing.
@@ -26,7 +25,7 @@ Partial Public Class frmMain
         dlgAddFolder.TopMost = Me.TopMost
 
         If dlgAddFolder.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            xNode2.Text = dlgAddFolder.txtTitle.Text
+            tvnNode.Text = dlgAddFolder.txtTitle.Text
             tvTreeView1.SetXmlValue(xNode, mcXmlData.Title, dlgAddFolder.txtTitle.Text)
             tvTreeView1.SetXmlValue(xNode, mcXmlData.ForeColor, dlgAddFolder.ForeColorField)
             tvTreeView1.SetXmlValue(xNode, mcXmlData.BackColor, dlgAddFolder.BackColorField)
@@ -36,17 +35,17 @@ Partial Public Class frmMain
 
             If gSettings.ShowTreeIcons <> "0" Then ' show tree icons and separate icons distinguishing the treenode state (collapsed/expanded)
                 If gSettings.ShowTreeIndividualIcons = "0" Then ' show tree icons and use separate icons distinguishing the treenode state (collapsed/expanded)
-                    xNode2.ImageKey = "<k1>" ' icon for the collapsed state
-                    xNode2.SelectedImageKey = "<k2>" ' icon for the expanded state
+                    tvnNode.ImageKey = "<k1>" ' icon for the collapsed state
+                    tvnNode.SelectedImageKey = "<k2>" ' icon for the expanded state
                 Else ' show individual icons
-                    xNode2.ImageKey = LoadIcon(dlgAddFolder.IconField1, "<k1>") ' icon for the collapsed state
-                    xNode2.SelectedImageKey = LoadIcon(dlgAddFolder.IconField2, "<k2>") ' icon for the expanded state
+                    tvnNode.ImageKey = LoadIcon(dlgAddFolder.IconField1, "<k1>") ' icon for the collapsed state
+                    tvnNode.SelectedImageKey = LoadIcon(dlgAddFolder.IconField2, "<k2>") ' icon for the expanded state
                 End If
             End If
 
             ' next two lines must be placed before the treenode/listviewitem refreshing, otherwise these changes wont be reflected
-            SetNodeColorAndFont(xNode2)
-            SetFolderItemColorAndFont(xNode2)
+            SetNodeColorAndFont(tvnNode)
+            SetFolderItemColorAndFont(tvnNode)
         End If
 
         dlgAddFolder.Close()
@@ -176,20 +175,20 @@ Partial Public Class frmMain
     End Sub
     Private Sub ShowItemsCount()
         Dim intCount As Integer
-        Dim intOffset3 As Integer
+        Dim intOffset As Integer
 
         intCount = lvListView1.Items.Count
-        intOffset3 = 0
+        intOffset = 0
 
         If intCount > 0 Then
             ' Only row 0 is checked for the go-to-parent entry, and that row is not counted.
             If mcXmlData.IsGoToParenItem(lvListView1.Items(0)) Then intCount -= 1
             ' Text 321 is used for zero or one item and 322 for two or more. For example, 3 rows
             ' including the go-to-parent row count as 2 and use 322.
-            If intCount > 1 Then intOffset3 = 1 ' 05.Feb.2013 - was done to solve the bug 1 item selected but displayed as 2 items selected instead
+            If intCount > 1 Then intOffset = 1 ' 05.Feb.2013 - was done to solve the bug 1 item selected but displayed as 2 items selected instead
         End If
 
-        StatusBar1.Items(0).Text = ReplaceNumericVariable(GetText(321 + intOffset3), CStr(intCount))
+        sbpItemsCount.Text = ReplaceNumericVariable(GetText(321 + intOffset), CStr(intCount))
     End Sub
     Private Sub UpdateIcons()
 
@@ -331,11 +330,7 @@ Partial Public Class frmMain
             Me.Cursor = Cursors.WaitCursor
 
             Try
-                If strPassword = String.Empty Then
-                    tvTreeView1.SaveAs(strFileName, strPassword, XmlTreeView.EncryptionType.Binary)
-                Else
-                    tvTreeView1.SaveAs(strFileName, strPassword, XmlTreeView.EncryptionType.Binary)
-                End If
+                tvTreeView1.SaveAs(strFileName, strPassword, XmlTreeView.EncryptionType.Binary)
 
                 ' When mRecentFiles is Nothing the recent list is skipped and the save still
                 ' counts as done.
@@ -642,7 +637,7 @@ Partial Public Class frmMain
     ' ********************************************************************************************************************************************************************
 
     ' *********************************************************************************************************************************
-    Private Sub TextBox1_DragDrop(ByVal sender As Object,
+    Private Sub txtDescription_DragDrop(ByVal sender As Object,
                                   ByVal e As DragEventArgs) Handles txtDescription.DragDrop
         Dim strFileNames As String()
 
@@ -656,7 +651,7 @@ Partial Public Class frmMain
             End If
         End If
     End Sub
-    Private Sub TextBox1_DragOver(ByVal sender As Object, _
+    Private Sub txtDescription_DragOver(ByVal sender As Object, _
                         ByVal e As DragEventArgs) Handles txtDescription.DragOver
 
         ' Only file drops are accepted, shown as a copy; any other data is refused.
@@ -670,7 +665,7 @@ Partial Public Class frmMain
     ''' Every edit is written straight into the selected item's XML node. With no list item, the
     ''' edit has no node to go to and is not stored.
     ''' </summary>
-    Private Sub TextBox1_TextChanged(ByVal sender As Object, _
+    Private Sub txtDescription_TextChanged(ByVal sender As Object, _
                         ByVal e As EventArgs) Handles txtDescription.TextChanged
         tvTreeView1.SetXmlValue(CType(lvListView1.SelectedItem?.Tag, XmlNode), mcXmlData.Text, txtDescription.Text)
     End Sub
@@ -784,11 +779,11 @@ Partial Public Class frmMain
         dlgAddFolder.TopMost = Me.TopMost
 
         If dlgAddFolder.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Dim xNode2 As TreeNode
+            Dim tvnNode As TreeNode
             Dim xNode As XmlNode
 
-            xNode2 = tvTreeView1.AddFolder(dlgAddFolder.txtTitle.Text)
-            xNode = CType(xNode2.Tag, XmlNode)
+            tvnNode = tvTreeView1.AddFolder(dlgAddFolder.txtTitle.Text)
+            xNode = CType(tvnNode.Tag, XmlNode)
 
             tvTreeView1.SetXmlValue(xNode, mcXmlData.Title, dlgAddFolder.txtTitle.Text)
             tvTreeView1.SetXmlValue(xNode, mcXmlData.ForeColor, dlgAddFolder.ForeColorField)
@@ -799,20 +794,20 @@ Partial Public Class frmMain
 
             If gSettings.ShowTreeIcons <> "0" Then ' show tree icons and separate icons distinguishing the treenode state (collapsed/expanded)
                 If gSettings.ShowTreeIndividualIcons = "0" Then ' show tree icons and use separate icons distinguishing the treenode state (collapsed/expanded)
-                    xNode2.ImageKey = "<k1>" ' icon for the collapsed state
-                    xNode2.SelectedImageKey = "<k2>" ' icon for the expanded state
+                    tvnNode.ImageKey = "<k1>" ' icon for the collapsed state
+                    tvnNode.SelectedImageKey = "<k2>" ' icon for the expanded state
                 Else ' show individual icons
-                    xNode2.ImageKey = LoadIcon(dlgAddFolder.IconField1, "<k1>") ' icon for the collapsed state
-                    xNode2.SelectedImageKey = LoadIcon(dlgAddFolder.IconField2, "<k2>") ' icon for the expanded state
+                    tvnNode.ImageKey = LoadIcon(dlgAddFolder.IconField1, "<k1>") ' icon for the collapsed state
+                    tvnNode.SelectedImageKey = LoadIcon(dlgAddFolder.IconField2, "<k2>") ' icon for the expanded state
                 End If
             End If
 
             ' next two lines must be placed before the treenode/listviewitem refreshing, otherwise these changes wont be reflected
-            SetNodeColorAndFont(xNode2)
-            SetFolderItemColorAndFont(xNode2)
+            SetNodeColorAndFont(tvnNode)
+            SetFolderItemColorAndFont(tvnNode)
 
             ' the new created folder treenode must be selected with this statement
-            tvTreeView1.SelectedNode = xNode2
+            tvTreeView1.SelectedNode = tvnNode
         End If
 
         dlgAddFolder.Close()

@@ -3,49 +3,42 @@ Imports System.IO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Window state"
-#End Region
-
-
-#Region "Last insertion"
-#End Region
-
 #Region "Menu | Edit"
     Private Sub mnuEditAddItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditAddItem.Click, mnuXmlListViewContextAddItem.Click, tbAddItem.Click
-        Dim x As New frmAddItem
+        Dim dlgAddItem As New frmAddItem
         ' The default title is the localized "New item" plus the current count of item elements.
-        x.txtTitle.Text = Language.GetText(333) & " " & Me.tvTreeView1.GetItemElementCount() '"New item "
-        x.InitOptions(String.Empty, String.Empty, String.Empty, String.Empty, String.Empty)
-        x.TopMost = TopMost
-        If x.ShowDialog = Windows.Forms.DialogResult.OK Then
+        dlgAddItem.txtTitle.Text = Language.GetText(333) & " " & Me.tvTreeView1.GetItemElementCount() '"New item "
+        dlgAddItem.InitOptions(String.Empty, String.Empty, String.Empty, String.Empty, String.Empty)
+        dlgAddItem.TopMost = TopMost
+        If dlgAddItem.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' The icon path is stored in its variable form, and the list icon then follows the
             ' icon settings.
-            Me.AddNewItem(New String() {x.txtTitle.Text, x.txtShortcut.Text, x.ControlKeysField, x.txtDescription.Text, x.ForeColorField, x.BackColorField, x.FontField, cFunc.ConvertRealPathToVariable(x.IconField1), String.Empty, x.Font2Field})
+            Me.AddNewItem(New String() {dlgAddItem.txtTitle.Text, dlgAddItem.txtShortcut.Text, dlgAddItem.ControlKeysField, dlgAddItem.txtDescription.Text, dlgAddItem.ForeColorField, dlgAddItem.BackColorField, dlgAddItem.FontField, cFunc.ConvertRealPathToVariable(dlgAddItem.IconField1), String.Empty, dlgAddItem.Font2Field})
             If gSettings.ShowListIcons <> "0" Then
                 If gSettings.ShowListIndividualIcons = "0" Then
                     Me.lvListView1.SelectedItem.ImageKey = "<k3>"
                 Else
-                    Me.lvListView1.SelectedItem.ImageKey = LoadIcon(x.IconField1, "<k3>")
+                    Me.lvListView1.SelectedItem.ImageKey = LoadIcon(dlgAddItem.IconField1, "<k3>")
                 End If
             End If
         End If
-        x.Close()
+        dlgAddItem.Close()
     End Sub
 
     Private Sub mnuEditRepeat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditRepeat.Click, mnuXmlListViewContextRepeat.Click
         'copy selected item
         Dim nodSelected As Xml.XmlNode = CType(Me.lvListView1.SelectedItem.Tag, Xml.XmlNode)
-        Dim x As New frmAddItem
-        x.txtTitle.SetText(Me.lvListView1.SelectedItem.Text)
-        x.txtShortcut.SetText(String.Empty)
-        x.txtDescription.SetText(Me.txtDescription.Text)
-        x.FillControlKeysList(Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.MovementKeys))
-        x.InitOptions(Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.ForeColor), Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.BackColor), Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.Font), Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.Font2), cFunc.ConvertVariablePathToReal(Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.Icon1)))
-        x.TopMost = TopMost
-        If x.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Me.AddNewItem(New String() {x.txtTitle.Text, x.txtShortcut.Text, x.ControlKeysField, x.txtDescription.Text, x.ForeColorField, x.BackColorField, x.FontField, cFunc.ConvertRealPathToVariable(x.IconField1), String.Empty, x.Font2Field})
+        Dim dlgAddItem As New frmAddItem
+        dlgAddItem.txtTitle.SetText(Me.lvListView1.SelectedItem.Text)
+        dlgAddItem.txtShortcut.SetText(String.Empty)
+        dlgAddItem.txtDescription.SetText(Me.txtDescription.Text)
+        dlgAddItem.FillControlKeysList(Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.MovementKeys))
+        dlgAddItem.InitOptions(Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.ForeColor), Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.BackColor), Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.Font), Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.Font2), cFunc.ConvertVariablePathToReal(Me.tvTreeView1.GetXmlValue(nodSelected, mcXmlData.Icon1)))
+        dlgAddItem.TopMost = TopMost
+        If dlgAddItem.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Me.AddNewItem(New String() {dlgAddItem.txtTitle.Text, dlgAddItem.txtShortcut.Text, dlgAddItem.ControlKeysField, dlgAddItem.txtDescription.Text, dlgAddItem.ForeColorField, dlgAddItem.BackColorField, dlgAddItem.FontField, cFunc.ConvertRealPathToVariable(dlgAddItem.IconField1), String.Empty, dlgAddItem.Font2Field})
         End If
-        x.Close()
+        dlgAddItem.Close()
     End Sub
 
     Private Sub AddNewItem(ByVal strValues() As String)
@@ -242,21 +235,21 @@ Partial Public Class frmMain
         Dim strIndividualFonts As String = gSettings.ApplyTreeIndividualFonts
         Dim strRecentFilesCount As String = gSettings.RecentFilesCount
 
-        Dim x As New frmOptions
-        x.TopMost = TopMost
-        If x.ShowDialog = Windows.Forms.DialogResult.OK Then
-            If strIconSize <> gSettings.IconSize OrElse strShowTreeIcons <> gSettings.ShowTreeIcons OrElse strShowTreeIndividualIcons <> gSettings.ShowTreeIndividualIcons OrElse strShowListIcons <> gSettings.ShowListIcons OrElse strUseDefaultIcons <> gSettings.UseDefaultIcons OrElse x.IconListChanged Then
+        Dim dlgOptions As New frmOptions
+        dlgOptions.TopMost = TopMost
+        If dlgOptions.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If strIconSize <> gSettings.IconSize OrElse strShowTreeIcons <> gSettings.ShowTreeIcons OrElse strShowTreeIndividualIcons <> gSettings.ShowTreeIndividualIcons OrElse strShowListIcons <> gSettings.ShowListIcons OrElse strUseDefaultIcons <> gSettings.UseDefaultIcons OrElse dlgOptions.IconListChanged Then
                 UpdateIcons()
             End If
 
             If strHotkey1 <> gSettings.Hotkey1 Then
-                RegisterHotkey(1)
+                RegisterHotkey(GlobalHotkeyCodes.MainWindowShowHide)
             End If
             If strHotkey2 <> gSettings.Hotkey2 Then
-                RegisterHotkey(2)
+                RegisterHotkey(GlobalHotkeyCodes.SendText)
             End If
             If strHotkey3 <> gSettings.Hotkey3 Then
-                RegisterHotkey(3)
+                RegisterHotkey(GlobalHotkeyCodes.CountText)
             End If
 
             ' Language file names are compared without case, so a change in letter case alone does
@@ -315,22 +308,22 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuHelpAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpAbout.Click, mnuNotifyContextAbout.Click
-        Dim x As New frmAbout
-        x.TopMost = TopMost
-        x.ShowDialog()
-        x.Close()
+        Dim dlgAbout As New frmAbout
+        dlgAbout.TopMost = TopMost
+        dlgAbout.ShowDialog()
+        dlgAbout.Close()
     End Sub
 #End Region
 
 
 #Region "System Wide Hotkeys"
 
-    Private Sub RegisterHotkey(ByVal i As Integer)
+    Private Sub RegisterHotkey(ByVal intHotkey As Integer)
         Dim intModifiers As Integer
         Dim intKey As Integer
 
-        Select Case i
-            Case 1
+        Select Case intHotkey
+            Case GlobalHotkeyCodes.MainWindowShowHide
                 ' Hotkey settings are stored as "modifiers|key", and a key of -1 means no hotkey.
                 ' A value without "|" makes Substring throw here.
                 intModifiers = CInt(gSettings.Hotkey1.Substring(0, gSettings.Hotkey1.IndexOf("|"c)))
@@ -349,7 +342,7 @@ Partial Public Class frmMain
                         mHotkey1.RegisterHotkey(CType(intModifiers, SystemWideHotkey.Modifiers), CType(intKey, Keys))
                     End If
                 End If
-            Case 2
+            Case GlobalHotkeyCodes.SendText
                 intModifiers = CInt(gSettings.Hotkey2.Substring(0, gSettings.Hotkey2.IndexOf("|"c)))
                 intKey = CInt(gSettings.Hotkey2.Substring(gSettings.Hotkey2.IndexOf("|"c) + 1))
                 If mHotkey2 Is Nothing Then
@@ -363,7 +356,7 @@ Partial Public Class frmMain
                         mHotkey2.RegisterHotkey(CType(intModifiers, SystemWideHotkey.Modifiers), CType(intKey, Keys))
                     End If
                 End If
-            Case 3
+            Case GlobalHotkeyCodes.CountText
                 intModifiers = CInt(gSettings.Hotkey3.Substring(0, gSettings.Hotkey3.IndexOf("|"c)))
                 intKey = CInt(gSettings.Hotkey3.Substring(gSettings.Hotkey3.IndexOf("|"c) + 1))
                 If mHotkey3 Is Nothing Then
@@ -403,7 +396,7 @@ Partial Public Class frmMain
     ''' is restored only after the text and movement keys are sent, so the user's clipboard survives
     ''' the paste.
     ''' </summary>
-    Private Sub mHotkey2HotkeyPressed() Handles mHotkey2.HotkeyPressed
+    Private Sub mHotkey2_HotkeyPressed() Handles mHotkey2.HotkeyPressed
         If Me.tvTreeView1.FileLoaded Then
             Clip.SaveClipboard()
             Dim strShortcut As String = Clip.GetShortcut 'clipboard shortcut
@@ -467,7 +460,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub mnuNotifyExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotifyContextExit.Click
+    Private Sub mnuNotifyContextExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotifyContextExit.Click
         ' The flag is set before Close, so it is already True while the closing events run.
         Me.mblnClosedByMenuCommand = True
         Me.Close()
@@ -502,10 +495,10 @@ Partial Public Class frmMain
             Dim decReturn As Decimal
             Decimal.TryParse(strReturn, decReturn)
             If decReturn > CDec(gstrApplicationVersion) Then
-                Dim xUpdate As New frmUpdate
-                xUpdate.NewVersion = strReturn
-                xUpdate.ShowDialog()
-                xUpdate.Close()
+                Dim dlgUpdate As New frmUpdate
+                dlgUpdate.NewVersion = strReturn
+                dlgUpdate.ShowDialog()
+                dlgUpdate.Close()
             Else
                 MessageBox.Show(Language.GetText(917), gstrApplicationTitle, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             End If
@@ -584,8 +577,8 @@ Partial Public Class frmMain
     ''' This returns whether the load succeeded. Recent-file, icon, colour and selection steps run
     ''' only on success, and any error in them is swallowed so the file stays loaded.
     ''' </summary>
-    Private Overloads Function OpenFile(ByVal strFileName As String, ByVal blnAddToRecentFiles As Boolean, ByVal pp As String, ByVal blnCreateNewDocIfOpenFail As Boolean) As Boolean
-        Dim blnRetval As Boolean = Me.OpenFile_2(strFileName, pp)
+    Private Overloads Function OpenFile(ByVal strFileName As String, ByVal blnAddToRecentFiles As Boolean, ByVal strPassword As String, ByVal blnCreateNewDocIfOpenFail As Boolean) As Boolean
+        Dim blnRetval As Boolean = Me.ConfirmAndOpenFile(strFileName, strPassword)
         If blnRetval Then
             Try
                 If blnAddToRecentFiles Then
@@ -638,7 +631,7 @@ Partial Public Class frmMain
     ''' Falling off the end returns False. That covers unsaved changes being kept, a cancelled file
     ''' dialog, and a missing file; in the last case a new document has already been created.
     ''' </summary>
-    Private Function OpenFile_2(ByVal strFileName As String, ByVal p As String) As Boolean
+    Private Function ConfirmAndOpenFile(ByVal strFileName As String, ByVal strPassword As String) As Boolean
 
         If Me.FileChangesSaved Then
             If strFileName = String.Empty Then
@@ -651,7 +644,7 @@ Partial Public Class frmMain
 
             If strFileName <> String.Empty Then
                 If File.Exists(strFileName) Then
-                    Return Me.OpenFile(strFileName, p)
+                    Return Me.OpenFile(strFileName, strPassword)
                 Else
                     MessageBox.Show(Me, Language.ReplaceStringVariable(Language.GetText(908), strFileName), gstrApplicationTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Me.CreateNewDocument()

@@ -3,14 +3,9 @@ Option Explicit On
 Option Infer Off
 
 Imports System.IO
-Imports System.Windows
 
 Partial Public Class frmMain
 	Inherits System.Windows.Forms.Form
-
-#Region "Private consts and variables"
-
-#End Region ' Private consts and variables
 
 #Region "Public functions"
 
@@ -18,29 +13,29 @@ Partial Public Class frmMain
 	''' Open file for editing.
 	''' </summary>
 	''' <param name="strFileName">File name to open.</param>
-	''' <param name="p">Encryption password.</param>
+	''' <param name="strPassword">Encryption password.</param>
 	''' <returns>True on success, false otherwise.</returns>
 	''' <remarks></remarks>
-	Private Overloads Function OpenFile(ByVal strFileName As String, ByVal p As String) As Boolean
+	Private Overloads Function OpenFile(ByVal strFileName As String, ByVal strPassword As String) As Boolean
 		Dim blnResult As Boolean = True
 		Dim blnIsEncrypted As Boolean
 
 		blnIsEncrypted = IsEncrypted(strFileName)
 
 		If blnIsEncrypted = True Then
-			If p = String.Empty Then
+			If strPassword = String.Empty Then
 				' Counts down so the dialog shows the attempts left; five wrong passwords leave
 				' the result False.
 				For i As Integer = 5 To 1 Step -1
-					p = GetPassword(i)
+					strPassword = GetPassword(i)
 					' An empty entry, from Cancel or a blank box, stops the retries.
-					If p = String.Empty Then
+					If strPassword = String.Empty Then
 						' User pressed cancel 
 						blnResult = False
 						Exit For
 					End If
 
-					blnResult = IsValidPassword(strFileName, p)
+					blnResult = IsValidPassword(strFileName, strPassword)
 
 					If blnResult = True Then
 						Exit For
@@ -48,14 +43,14 @@ Partial Public Class frmMain
 				Next
 			Else
 				' A password passed in is checked once, without a prompt.
-				blnResult = IsValidPassword(strFileName, p)
+				blnResult = IsValidPassword(strFileName, strPassword)
 			End If
 		End If
 
 		If blnResult = True Then
 			' Only plain files are read here; encrypted ones just get Password and FileName set.
 			If blnIsEncrypted = True Then
-				tvTreeView1.Password = p
+				tvTreeView1.Password = strPassword
 				tvTreeView1.FileName = strFileName
 
 				' Remembered only when LoadLastFile is not "0" and the file did not come from the
@@ -129,22 +124,20 @@ Partial Public Class frmMain
 	''' <returns>Entered password.</returns>
 	''' <remarks></remarks>
 	Private Function GetPassword(ByVal intTryNumber As Integer) As String
-		Dim strPassword As String, frmEP As New frmEnterPassword
-		Dim frmResult As DialogResult
+		Dim strPassword As String, dlgEnterPassword As New frmEnterPassword
 
 		strPassword = String.Empty
-		Language.LocalizeForm(frmEP)
+		Language.LocalizeForm(dlgEnterPassword)
 
 		' Matches the main window so a topmost main window cannot hide the dialog.
-		frmEP.TopMost = Me.TopMost
-		frmEP.lblTryNumber.Text = CStr(intTryNumber)
-		frmResult = frmEP.ShowDialog()
-		If frmResult = DialogResult.OK Then
-			strPassword = frmEP.txtPassword.Text
+		dlgEnterPassword.TopMost = Me.TopMost
+		dlgEnterPassword.lblTryNumber.Text = CStr(intTryNumber)
+		If dlgEnterPassword.ShowDialog() = DialogResult.OK Then
+			strPassword = dlgEnterPassword.txtPassword.Text
 		End If
 
-		frmEP.Close()
-		frmEP.Dispose()
+		dlgEnterPassword.Close()
+		dlgEnterPassword.Dispose()
 
 		Return strPassword
 	End Function

@@ -1,7 +1,3 @@
-Imports System.ComponentModel
-Imports System.Security.Cryptography
-Imports System.Threading
-
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form

@@ -62,7 +62,7 @@ Public Class DocumentTests
         Assert.Equal(strFile, frm.tvTreeView1.FileName)
         CallPrivate(frm.lvListView1, "OnDragDrop", drop(Folder & "Sample.ftdf"))
         Assert.Equal(Folder & "Sample.ftdf", frm.tvTreeView1.FileName)
-        CallPrivate(frm, "TextBox1_DragDrop", frm.txtDescription, drop(strFile))
+        CallPrivate(frm, "txtDescription_DragDrop", frm.txtDescription, drop(strFile))
         Assert.Equal(strFile, frm.tvTreeView1.FileName)
         File.Delete(strFile)
     End Sub

@@ -1,4 +1,0 @@
-Partial Public Class frmMain
-    Inherits Form
-
-End Class
