@@ -24,7 +24,7 @@ Public Class frmAddFolder
     ''' <summary>
     ''' Ctrl+Enter confirms like a click on OK.
     ''' </summary>
-    Private Sub frmAddItem_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+    Private Sub frmAddFolder_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.Control Then
             If e.KeyCode = Keys.Enter Then
                 cmdOK.PerformClick()
@@ -33,7 +33,7 @@ Public Class frmAddFolder
         End If
     End Sub
 
-    Private Sub frmAddItem_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmAddFolder_Load(sender As Object, e As EventArgs) Handles Me.Load
         LocalizeForm(Me)
     End Sub
 
@@ -82,24 +82,24 @@ Public Class frmAddFolder
     ''' chosen colour.
     ''' </summary>
     Private Sub lblForeColor_Click(sender As Object, e As EventArgs) Handles lblForeColor.Click, lblBackColor.Click
-        Dim frmColor As New ColorDialog
+        Dim dlgColor As New ColorDialog
         Dim labMe As Label = CType(sender, Label)
 
-        frmColor.Color = labMe.BackColor
+        dlgColor.Color = labMe.BackColor
 
-        If frmColor.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            labMe.BackColor = frmColor.Color
+        If dlgColor.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            labMe.BackColor = dlgColor.Color
             cmdOK.Enabled = Not txtTitle.Text = String.Empty
         End If
     End Sub
 
     Private Sub cmdChangeFont_Click(sender As Object, e As EventArgs) Handles cmdChangeFont.Click
-        Dim frmFont As New FontDialog
+        Dim dlgFont As New FontDialog
 
-        frmFont.Font = lblFontPreview.Font
+        dlgFont.Font = lblFontPreview.Font
 
-        If frmFont.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            lblFontPreview.Font = frmFont.Font
+        If dlgFont.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            lblFontPreview.Font = dlgFont.Font
             cmdOK.Enabled = Not txtTitle.Text = String.Empty
         End If
     End Sub
@@ -136,15 +136,15 @@ Public Class frmAddFolder
 
     Private Sub picIcon_Click(sender As Object, e As EventArgs) Handles picIcon1.Click, picIcon2.Click
         Dim picMe As PictureBox = CType(sender, PictureBox)
-        Dim frmOpenFile As New OpenFileDialog
+        Dim dlgOpenFile As New OpenFileDialog
 
-        frmOpenFile.Filter = "Icon Files|*.ico"
+        dlgOpenFile.Filter = "Icon Files|*.ico"
 
         ' The Icon constructor throws on a file that is not a readable icon. The error message is
         ' then shown, and the image and field stay as they were.
-        If frmOpenFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If dlgOpenFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
-                Dim icnIcon As Icon = New Icon(frmOpenFile.FileName)
+                Dim icnIcon As Icon = New Icon(dlgOpenFile.FileName)
                 picMe.Image = icnIcon.ToBitmap()
                 icnIcon.Dispose()
 
@@ -153,9 +153,9 @@ Public Class frmAddFolder
                 ' One handler serves both picture boxes; the sender decides which field gets the
                 ' path, stored in lower case.
                 If picMe.Equals(picIcon1) Then
-                    IconField1 = frmOpenFile.FileName.ToLower
+                    IconField1 = dlgOpenFile.FileName.ToLower
                 Else
-                    IconField2 = frmOpenFile.FileName.ToLower
+                    IconField2 = dlgOpenFile.FileName.ToLower
                 End If
             Catch ex As Exception
                 MessageBox.Show(Me, GetText(921), gstrApplicationTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)

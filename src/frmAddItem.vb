@@ -27,11 +27,11 @@ Public Class frmAddItem
         lvMovementKeys.Items.Clear()
         If strValue <> String.Empty Then
             Dim I As Integer
-            Dim SplitItems() As String = strValue.Split(CChar("\"))
+            Dim SplitItems() As String = strValue.Split("\"c)
             Dim SplitItem() As String
             For I = 0 To SplitItems.Length - 1
                 If SplitItems(I) <> String.Empty Then
-                    SplitItem = SplitItems(I).Split(CChar("|"))
+                    SplitItem = SplitItems(I).Split("|"c)
                     lvMovementKeys.Items.Add(New ListViewItem(SplitItem))
                 End If
             Next
@@ -156,7 +156,7 @@ Public Class frmAddItem
         Me.ContextMenuStrip1.Show(Cursor.Position)
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         ' Each key menu item adds a row with count "1" and then opens the count for editing.
         lvMovementKeys.Items.Add(New ListViewItem(New String() {"1", "Right"}))
         BeginEdit()
@@ -254,11 +254,11 @@ Public Class frmAddItem
     ''' </summary>
     Private Sub lblForeColor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblForeColor.Click, lblBackColor.Click
         ' Choose a color for one item only (other than main setting)
-        Dim oForm As New Windows.Forms.ColorDialog
+        Dim dlgColor As New Windows.Forms.ColorDialog
         Dim o As System.Windows.Forms.Label = CType(sender, Label)
-        oForm.Color = o.BackColor
-        If oForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            o.BackColor = oForm.Color
+        dlgColor.Color = o.BackColor
+        If dlgColor.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            o.BackColor = dlgColor.Color
             Me.cmdOK.Enabled = Me.txtTitle.Text <> String.Empty
         End If
     End Sub
@@ -269,9 +269,7 @@ Public Class frmAddItem
         FD.Font = Me.lblFontPreview.Font
         If FD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Me.lblFontPreview.Font = FD.Font
-            ' This parses as (Text = String.Empty) = False, which is the same test as Text <>
-            ' String.Empty used elsewhere.
-            Me.cmdOK.Enabled = Me.txtTitle.Text = String.Empty = False
+            Me.cmdOK.Enabled = Me.txtTitle.Text <> String.Empty
         End If
     End Sub
 
@@ -283,7 +281,7 @@ Public Class frmAddItem
             Me.lblFont2Preview.Font = FD.Font
             ' The description box previews text in the second font.
             Me.txtDescription.Font = FD.Font
-            Me.cmdOK.Enabled = Me.txtTitle.Text = String.Empty = False
+            Me.cmdOK.Enabled = Me.txtTitle.Text <> String.Empty
         End If
     End Sub
 
@@ -303,7 +301,7 @@ Public Class frmAddItem
         Me.txtDescription.Font = Me.lblFont2Preview.Font
         Me.cmdChangeFont.Enabled = Not Me.chkUseMainFont.Checked
         Me.cmdChangeFont2.Enabled = Not Me.chkUseMainFont.Checked
-        Me.cmdOK.Enabled = Me.txtTitle.Text = String.Empty = False
+        Me.cmdOK.Enabled = Me.txtTitle.Text <> String.Empty
     End Sub
 
     ''' <summary>

@@ -45,38 +45,38 @@ Public Class frmOptions
 
             ' Flags are stored as "1" or "0". Any other string loads as unchecked, and OK writes
             ' back "0" for it.
-            chkShowTreeLines.Checked = If(gSettings.ShowTreeLines = "1", 1, 0)
-            chkShowTreeRootLines.Checked = If(gSettings.ShowTreeRootLines = "1", 1, 0)
-            chkShowListGridLines.Checked = If(gSettings.ShowListGridLines = "1", 1, 0)
+            chkShowTreeLines.Checked = (gSettings.ShowTreeLines = "1")
+            chkShowTreeRootLines.Checked = (gSettings.ShowTreeRootLines = "1")
+            chkShowListGridLines.Checked = (gSettings.ShowListGridLines = "1")
 
             lblFontPreview.Font = ConvertStringToFont(gSettings.MainFont)
             lblFontPreview2.Font = ConvertStringToFont(gSettings.MainFont2)
-            chkApplyTreeIndividualFonts.Checked = If(gSettings.ApplyTreeIndividualFonts = "1", 1, 0)
-            chkApplyListIndividualFonts.Checked = If(gSettings.ApplyListIndividualFonts = "1", 1, 0)
-            chkApplyTextIndividualFonts.Checked = If(gSettings.ApplyTextIndividualFonts = "1", 1, 0)
+            chkApplyTreeIndividualFonts.Checked = (gSettings.ApplyTreeIndividualFonts = "1")
+            chkApplyListIndividualFonts.Checked = (gSettings.ApplyListIndividualFonts = "1")
+            chkApplyTextIndividualFonts.Checked = (gSettings.ApplyTextIndividualFonts = "1")
 
             ' Colours are stored as ARGB integers in string form, and OK writes them back the same
             ' way.
             lblForecolor.BackColor = Color.FromArgb(CInt(gSettings.ForeColor))
             lblBackcolor.BackColor = Color.FromArgb(CInt(gSettings.BackColor))
-            chkApplyTreeIndividualColors.Checked = If(gSettings.ApplyTreeIndividualColors = "1", 1, 0)
-            chkApplyListIndividualColors.Checked = If(gSettings.ApplyListIndividualColors = "1", 1, 0)
+            chkApplyTreeIndividualColors.Checked = (gSettings.ApplyTreeIndividualColors = "1")
+            chkApplyListIndividualColors.Checked = (gSettings.ApplyListIndividualColors = "1")
 
-            chkShowTreeIcons.Checked = If(gSettings.ShowTreeIcons = "1", 1, 0)
-            chkShowListIcons.Checked = If(gSettings.ShowListIcons = "1", 1, 0)
-            chkShowTreeIndividualIconSettings.Checked = If(gSettings.ShowTreeIndividualIcons = "1", 1, 0)
-            chkShowListIndividualIconSettings.Checked = If(gSettings.ShowListIndividualIcons = "1", 1, 0)
+            chkShowTreeIcons.Checked = (gSettings.ShowTreeIcons = "1")
+            chkShowListIcons.Checked = (gSettings.ShowListIcons = "1")
+            chkShowTreeIndividualIconSettings.Checked = (gSettings.ShowTreeIndividualIcons = "1")
+            chkShowListIndividualIconSettings.Checked = (gSettings.ShowListIndividualIcons = "1")
             cboIconSize.Items.AddRange(frmMain.tvTreeView1.IconSizes)
             ' IconSize is stored as an index into IconSizes, not as a size. Setting it raises
             ' SelectedIndexChanged, which already runs LoadIconSettings once.
             cboIconSize.SelectedIndex = CInt(gSettings.IconSize)
-            chkUseDefaultIcons.Checked = If(gSettings.UseDefaultIcons = "1", 1, 0)
+            chkUseDefaultIcons.Checked = (gSettings.UseDefaultIcons = "1")
             LoadIconSettings()
 
-            chkStartWithWindows.Checked = If(gSettings.StartWithWindows = "1", 1, 0)
-            chkMinimizeToSystemTray.Checked = If(gSettings.MinimizeToSystemTray = "1", 1, 0)
-            chkCaseSensitiveShortcut.Checked = If(gSettings.CaseSensitiveShortcut = "1", 1, 0)
-            chkLoadLastFile.Checked = If(gSettings.LoadLastFile = "1", 1, 0)
+            chkStartWithWindows.Checked = (gSettings.StartWithWindows = "1")
+            chkMinimizeToSystemTray.Checked = (gSettings.MinimizeToSystemTray = "1")
+            chkCaseSensitiveShortcut.Checked = (gSettings.CaseSensitiveShortcut = "1")
+            chkLoadLastFile.Checked = (gSettings.LoadLastFile = "1")
             ' NumericUpDown throws if the value is outside its range: 0 to 20 here and 50 to 2000
             ' for the delay. The Catch then skips every setting loaded after this point.
             updRecentFilesCount.Value = CDec(gSettings.RecentFilesCount)
@@ -485,12 +485,12 @@ Public Class frmOptions
 
 #End Region
 
-#Region "ListBox1_SelectedIndexChanged"
+#Region "lstHotkeys_SelectedIndexChanged"
 
     ''' <summary>
     ''' List rows 0 to 2 map to Hotkey1 to Hotkey3.
     ''' </summary>
-    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles lstHotkeys.SelectedIndexChanged
+    Private Sub lstHotkeys_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles lstHotkeys.SelectedIndexChanged
 
         Select Case lstHotkeys.SelectedIndex
             Case 0
@@ -507,24 +507,24 @@ Public Class frmOptions
 
 #Region "ShowHotkey"
 
-    Private Sub ShowHotkey(ByVal s As String)
+    Private Sub ShowHotkey(ByVal strHotkey As String)
 
-        Dim i1 As Integer
-        Dim i2 As Integer
+        Dim intModifiers As Integer
+        Dim intKeyCode As Integer
 
         ' The string must hold a "|". Without one, IndexOf returns -1 and Substring(0, -1) throws.
-        ' For "6|k", i1 is 6 (Ctrl 2 + Shift 4) and i2 is the key code k.
-        i1 = CInt(s.Substring(0, s.IndexOf("|"c)))
-        i2 = CInt(s.Substring(s.IndexOf("|"c) + 1))
+        ' For "6|k", intModifiers is 6 (Ctrl 2 + Shift 4) and intKeyCode is the key code k.
+        intModifiers = CInt(strHotkey.Substring(0, strHotkey.IndexOf("|"c)))
+        intKeyCode = CInt(strHotkey.Substring(strHotkey.IndexOf("|"c) + 1))
 
         ' Setting Text selects the matching item and raises cboKeysList.SelectedIndexChanged. Each
         ' Checked assignment below raises CheckedChanged too. Every step rebuilds the current
         ' hotkey from partial state, so only the rebuild after the last line holds the full value.
-        cboKeysList.Text = SystemWideHotkey.GetKeyName(i2)
-        chkAlt.Checked = CBool(i1 And 1)
-        chkCtrl.Checked = CBool(i1 And 2)
-        chkShift.Checked = CBool(i1 And 4)
-        chkWin.Checked = CBool(i1 And 8)
+        cboKeysList.Text = SystemWideHotkey.GetKeyName(intKeyCode)
+        chkAlt.Checked = CBool(intModifiers And SystemWideHotkey.Modifiers.Alt)
+        chkCtrl.Checked = CBool(intModifiers And SystemWideHotkey.Modifiers.Control)
+        chkShift.Checked = CBool(intModifiers And SystemWideHotkey.Modifiers.Shift)
+        chkWin.Checked = CBool(intModifiers And SystemWideHotkey.Modifiers.Win)
 
     End Sub
 
@@ -537,22 +537,22 @@ Public Class frmOptions
     ''' stored value is "3|" plus the key code. Index 0 to 2 selects Hotkey1 to Hotkey3; any other
     ''' index, such as -1, changes nothing.
     ''' </summary>
-    Private Sub BuildHotkey(ByVal i As Integer)
+    Private Sub BuildHotkey(ByVal intIndex As Integer)
 
-        Dim i1 As Integer = 0
+        Dim intModifiers As Integer = 0
 
-        i1 += If(chkAlt.Checked, 1, 0)
-        i1 += If(chkCtrl.Checked, 2, 0)
-        i1 += If(chkShift.Checked, 4, 0)
-        i1 += If(chkWin.Checked, 8, 0)
+        intModifiers += If(chkAlt.Checked, SystemWideHotkey.Modifiers.Alt, 0)
+        intModifiers += If(chkCtrl.Checked, SystemWideHotkey.Modifiers.Control, 0)
+        intModifiers += If(chkShift.Checked, SystemWideHotkey.Modifiers.Shift, 0)
+        intModifiers += If(chkWin.Checked, SystemWideHotkey.Modifiers.Win, 0)
 
-        Select Case i
+        Select Case intIndex
             Case 0
-                mstrHotkey1 = CStr(i1) & "|" & CStr(SystemWideHotkey.GetKeyCode(cboKeysList.Text))
+                mstrHotkey1 = CStr(intModifiers) & "|" & CStr(SystemWideHotkey.GetKeyCode(cboKeysList.Text))
             Case 1
-                mstrHotkey2 = CStr(i1) & "|" & CStr(SystemWideHotkey.GetKeyCode(cboKeysList.Text))
+                mstrHotkey2 = CStr(intModifiers) & "|" & CStr(SystemWideHotkey.GetKeyCode(cboKeysList.Text))
             Case 2
-                mstrHotkey3 = CStr(i1) & "|" & CStr(SystemWideHotkey.GetKeyCode(cboKeysList.Text))
+                mstrHotkey3 = CStr(intModifiers) & "|" & CStr(SystemWideHotkey.GetKeyCode(cboKeysList.Text))
         End Select
 
     End Sub
@@ -572,9 +572,9 @@ Public Class frmOptions
 
 #End Region
 
-#Region "ComboBox1_SelectedIndexChanged"
+#Region "cboKeysList_SelectedIndexChanged"
 
-    Private Sub ComboBox1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cboKeysList.SelectedIndexChanged
+    Private Sub cboKeysList_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cboKeysList.SelectedIndexChanged
 
         ' Index 0 is the "(None)" entry. Modifiers are cleared and disabled, and the flag stops
         ' the checkbox handler from rebuilding once per box. The single BuildHotkey at the end

@@ -1,5 +1,5 @@
 Public Class frmSearch
-    Private mstrSearchIn As Integer
+    Private mintSearchIn As Integer
     ''' <summary>
     ''' Find Next starts disabled and is enabled only once the combo box holds text.
     ''' </summary>
@@ -68,15 +68,15 @@ Public Class frmSearch
     End Sub
 
     Private Sub optText_CheckedChanged(sender As Object, e As EventArgs) Handles optText.CheckedChanged
-        mstrSearchIn = 1
+        mintSearchIn = 1
     End Sub
 
     Private Sub optTitle_CheckedChanged(sender As Object, e As EventArgs) Handles optTitle.CheckedChanged
-        mstrSearchIn = 2
+        mintSearchIn = 2
     End Sub
 
     Private Sub optShortcut_CheckedChanged(sender As Object, e As EventArgs) Handles optShortcut.CheckedChanged
-        mstrSearchIn = 3
+        mintSearchIn = 3
     End Sub
 
     Private Sub ReadSearchList()
