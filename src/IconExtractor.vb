@@ -45,7 +45,6 @@ Public Class IconExtractor
   ''' <remarks></remarks>
   Public Shared Function GetAssociatedIcon(ByVal strFileName As String, ByVal eSize As IconSize) As Bitmap
 
-    Dim lngResult As IntPtr
     Dim fil As New NativeMethods.SHFILEINFO
 
     ' The buffers are pre-sized to the fixed field lengths of the Win32 SHFILEINFO structure: 260
@@ -53,7 +52,7 @@ Public Class IconExtractor
     fil.szDisplayName = New String(ChrW(0), 260)
     fil.szTypeName = New String(ChrW(0), 80)
 
-    lngResult = NativeMethods.SHGetFileInfo(strFileName, 0, fil, Marshal.SizeOf(fil), SHGFI_ICON Or eSize)
+    NativeMethods.SHGetFileInfo(strFileName, 0, fil, Marshal.SizeOf(fil), SHGFI_ICON Or eSize)
 
     ' Nothing is returned when the shell gives no icon, as GetIcon does.
     If fil.hIcon.Equals(IntPtr.Zero) Then Return Nothing
@@ -80,7 +79,7 @@ Public Class IconExtractor
     Dim hLarge As IntPtr
     Dim hSmall As IntPtr
 
-    Dim lpbmp As Bitmap = Nothing
+    Dim bmpIcon As Bitmap = Nothing
 
     ' A count of 1 fills both a large and a small handle for this one index. A zero handle means
     ' the file has no icon of that size at that index.
@@ -90,7 +89,7 @@ Public Class IconExtractor
 
       If Not hSmall.Equals(IntPtr.Zero) Then
 
-        lpbmp = System.Drawing.Icon.FromHandle(hSmall).ToBitmap
+        bmpIcon = System.Drawing.Icon.FromHandle(hSmall).ToBitmap
 
       End If
 
@@ -98,7 +97,7 @@ Public Class IconExtractor
 
       If Not hLarge.Equals(IntPtr.Zero) Then
 
-        lpbmp = System.Drawing.Icon.FromHandle(hLarge).ToBitmap
+        bmpIcon = System.Drawing.Icon.FromHandle(hLarge).ToBitmap
 
       End If
 
@@ -110,7 +109,7 @@ Public Class IconExtractor
     NativeMethods.DestroyIcon(hLarge)
 
     ' Nothing is returned when the requested size has no icon at the given index.
-    Return lpbmp
+    Return bmpIcon
 
   End Function
 

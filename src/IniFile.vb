@@ -365,13 +365,7 @@ Public Class IniFile
       Return Nothing
     End If
 
-    Dim k As Key = sct.GetKey(strKeyName)
-
-    If k Is Nothing Then
-      Return Nothing
-    End If
-
-    Return k
+    Return sct.GetKey(strKeyName)
 
   End Function
 
@@ -624,9 +618,8 @@ Public Class IniFile
 
       Case SortOption.SortSectionNamesOnly
 
-        Dim srt As SectionsComparer = New SectionsComparer(eOrder)
         ' List.Sort is not stable, so sections whose names compare equal may swap places.
-        mlstSections.Sort(srt)
+        mlstSections.Sort(New SectionsComparer(eOrder))
         mblnChanged = True
 
     End Select

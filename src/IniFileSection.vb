@@ -219,12 +219,9 @@ Partial Public Class IniFile
     'passed parameter, respectively either Ascending or Descending
     Public Sub Sort(ByVal eOrder As SortOrder)
 
-      Dim cmp As KeysComparer
-
-      cmp = New KeysComparer(eOrder)
       ' All lines are sorted, including comment and empty lines, which compare by their Name.
       ' Empty lines have empty names, so they move to the top in ascending order.
-      mlstKeys.Sort(cmp)
+      mlstKeys.Sort(New KeysComparer(eOrder))
 
     End Sub
 

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Looks up UI text by numeric ID. A language file with one "ID=text" per line overrides the
 ''' built-in English entry by entry; IDs it lacks fall back to English, and IDs found in neither
@@ -276,9 +274,7 @@ Public NotInheritable Class Language
         For i As Integer = 0 To strValue.Length - 1
             intPos = strRes.IndexOf(mstrStringVar)
             If intPos >= 0 Then
-                Dim strPreLast As String = strRes.Substring(0, intPos)
-                Dim strPostFirst As String = strRes.Substring(intPos + Len(mstrStringVar))
-                strRes = strPreLast & strValue(i) & strPostFirst
+                strRes = strRes.Substring(0, intPos) & strValue(i) & strRes.Substring(intPos + Len(mstrStringVar))
             End If
         Next
         Return strRes
@@ -296,9 +292,7 @@ Public NotInheritable Class Language
         For i As Integer = 0 To strValue.Length - 1
             intPos = strRes.IndexOf(mstrNumericVar)
             If intPos >= 0 Then
-                Dim strPreLast As String = strRes.Substring(0, intPos)
-                Dim strPostFirst As String = strRes.Substring(intPos + Len(mstrNumericVar))
-                strRes = strPreLast & strValue(i) & strPostFirst
+                strRes = strRes.Substring(0, intPos) & strValue(i) & strRes.Substring(intPos + Len(mstrNumericVar))
             End If
         Next
         Return strRes
@@ -424,7 +418,7 @@ Public NotInheritable Class Language
                         Else
                             ' Tag "0" makes the item ask for ID 0, which the built-in table lacks,
                             ' so its text becomes empty unless the language file defines 0.
-                            tsItemSub.Tag = "0"c.ToString()
+                            tsItemSub.Tag = "0"
                         End If
                     End If
                     tsItemSub.Text = GetText(CInt(tsItemSub.Tag))
@@ -458,7 +452,7 @@ Public NotInheritable Class Language
                     If IsNumeric(tsItem.Text) Then
                         tsItem.Tag = tsItem.Text
                     Else
-                        tsItem.Tag = "0"c.ToString()
+                        tsItem.Tag = "0"
                     End If
                 End If
                 tsItem.Text = GetText(CInt(tsItem.Tag))

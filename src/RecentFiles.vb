@@ -1,7 +1,6 @@
 Option Strict On
 Option Explicit On
 
-Imports System.Collections.Generic
 Imports System.Text
 Imports Microsoft.Win32
 
@@ -10,7 +9,7 @@ Public Class RecentFiles
     Private Shared Function CompactPath(ByVal strPath As String, ByVal intMaxChars As UInteger) As String
         Dim sb As New StringBuilder(260)
         NativeMethods.PathCompactPathEx(sb, strPath, intMaxChars, 0)
-        Return sb.ToString().TrimEnd(New Char() {})
+        Return sb.ToString().TrimEnd()
     End Function
 
     Sub New(ByVal TargetMenuItem As ToolStripMenuItem)
@@ -97,15 +96,15 @@ Public Class RecentFiles
 
 
     Public Sub Remove(ByVal strFile As String)
-        Dim bolChanged As Boolean
+        Dim blnChanged As Boolean
 
         For i As Integer = mstrItems.Count - 1 To 0 Step -1
             If (String.Compare(strFile, mstrItems(i), True) = 0) Then
                 mstrItems.RemoveAt(i)
-                bolChanged = True
+                blnChanged = True
             End If
         Next
-        If (bolChanged) Then
+        If (blnChanged) Then
             BuildMenu()
         End If
     End Sub

@@ -8,8 +8,8 @@ Imports System.Text
 Public Class Rijndael
 
     Private Const mintOffset As Integer = 35
-    Private Const mintNnumberOfIterations As Integer = 1024
-    Private Const mstrDP As String = "<DEFAULT_PASSWORD>"
+    Private Const mintNumberOfIterations As Integer = 1024
+    Private Const mstrDefaultPassword As String = "<DEFAULT_PASSWORD>"
     Private Const mintKS As Integer = 256
 
     Private Shared mbytStamp As Byte() = {&H0, &H0, &H68, &HD8, &HEB,
@@ -21,7 +21,7 @@ Public Class Rijndael
                                    &HFF, &HFF}
 
     ' Placeholder: supply the 64-byte salt used to derive the keys.
-    Private Shared mbytSV As Byte() = New Byte(63) {}
+    Private Shared mbytSalt As Byte() = New Byte(63) {}
 
     Private Shared mbytIV As Byte() = {&H70, &H43, &H44, &H70, &HCE,
                                 &HB9, &HF0, &HA7, &H63, &HB5,
@@ -29,7 +29,7 @@ Public Class Rijndael
                                 &H5F}
 
     Public Shared Function EncryptToBase64(ByVal strText As String) As String
-        Return EncryptToBase64(strText, mstrDP)
+        Return EncryptToBase64(strText, mstrDefaultPassword)
     End Function
 
     Public Shared Function EncryptToBase64(ByVal strText As String, ByVal strPassword As String) As String
@@ -49,7 +49,7 @@ Public Class Rijndael
             Dim bytText As Byte()
 
             bytText = Encoding.UTF8.GetBytes(strText)
-            Dim derPass As New Rfc2898DeriveBytes(strPassword, mbytSV, mintNnumberOfIterations)
+            Dim derPass As New Rfc2898DeriveBytes(strPassword, mbytSalt, mintNumberOfIterations)
             Dim bytKey As Byte() = derPass.GetBytes(256 \ 8)
             Dim rijndaelCipher As New RijndaelManaged()
             rijndaelCipher.Mode = CipherMode.CBC
@@ -71,7 +71,7 @@ Public Class Rijndael
 
 
     Public Shared Function EncryptToBytes(ByVal strText As String) As Byte()
-        Return EncryptToBytes(strText, mstrDP)
+        Return EncryptToBytes(strText, mstrDefaultPassword)
     End Function
 
 
@@ -100,7 +100,7 @@ Public Class Rijndael
             Dim bytText As Byte()
 
             bytText = Encoding.UTF8.GetBytes(strText)
-            Dim derPass As New Rfc2898DeriveBytes(strPassword, mbytSV, mintNnumberOfIterations)
+            Dim derPass As New Rfc2898DeriveBytes(strPassword, mbytSalt, mintNumberOfIterations)
             Dim bytKey As Byte() = derPass.GetBytes(256 \ 8)
             Dim rijndaelCipher As New RijndaelManaged()
             rijndaelCipher.Mode = CipherMode.CBC
@@ -122,7 +122,7 @@ Public Class Rijndael
 
 
     Public Shared Function DecryptFromBase64(ByVal strBase64String As String) As String
-        Return DecryptFromBase64(strBase64String, mstrDP)
+        Return DecryptFromBase64(strBase64String, mstrDefaultPassword)
     End Function
 
 
@@ -161,7 +161,7 @@ Public Class Rijndael
             Dim bytCipher As Byte()
 
             bytCipher = Convert.FromBase64String(strBase64String)
-            Dim derPass As New Rfc2898DeriveBytes(strPassword, mbytSV, mintNnumberOfIterations)
+            Dim derPass As New Rfc2898DeriveBytes(strPassword, mbytSalt, mintNumberOfIterations)
             Dim bytKey As Byte() = derPass.GetBytes(256 \ 8)
             Dim rijndaelCipher As New RijndaelManaged()
             rijndaelCipher.Mode = CipherMode.CBC
@@ -189,7 +189,7 @@ Public Class Rijndael
 
 
     Public Shared Function DecryptFromBytes(ByVal aBytes As Byte()) As String
-        Return DecryptFromBytes(aBytes, mstrDP)
+        Return DecryptFromBytes(aBytes, mstrDefaultPassword)
     End Function
 
 
@@ -228,7 +228,7 @@ Public Class Rijndael
         Dim strText As String = String.Empty
 
         Try
-            Dim derPass As New Rfc2898DeriveBytes(strPassword, mbytSV, mintNnumberOfIterations)
+            Dim derPass As New Rfc2898DeriveBytes(strPassword, mbytSalt, mintNumberOfIterations)
             Dim bytKey As Byte() = derPass.GetBytes(256 \ 8)
             Dim rijndaelCipher As New RijndaelManaged()
             rijndaelCipher.Mode = CipherMode.CBC
@@ -278,15 +278,15 @@ Public Class Rijndael
         Inherits Exception
 
         Public Sub New(ByVal eCode As ErrorCode)
-            mintCode = eCode
+            meCode = eCode
         End Sub
 
         Public ReadOnly Property Code() As ErrorCode
             Get
-                Return mintCode
+                Return meCode
             End Get
         End Property
-        Private mintCode As ErrorCode
+        Private meCode As ErrorCode
     End Class
 
     Public Enum ErrorCode

@@ -18,12 +18,11 @@ Public Class cFunc
 
       'if so then replace the variable with the fully qualified path to the
       'application folder
-      strPath = gstrApplicationFolder & strPath.Substring(8)
+      strPath = gstrApplicationFolder & strPath.Substring(mstrAppDir.Length)
 
     End If
-    ' The offset 8 used above is the length of "AppDir:\". So "AppDir:\data\a.ini" becomes the
-    ' application folder followed by "data\a.ini". Environment variables such as %TEMP% are
-    ' expanded only after that swap, so a path can mix both forms.
+    ' "AppDir:\data\a.ini" becomes the application folder followed by "data\a.ini". Environment
+    ' variables such as %TEMP% are expanded only after that swap, so a path can mix both forms.
     Dim stb As New System.Text.StringBuilder(mintMaxPath)
 
     Dim intSize As Integer = NativeMethods.ExpandEnvironmentStrings(strPath, stb, mintMaxPath)
@@ -122,7 +121,7 @@ Public Class cFunc
   ''' <returns></returns>
   Public Shared Function GetDataFromMySite(ByVal strURL As String) As String
 
-    Dim strVersionData As String = String.Empty
+    Dim strData As String = String.Empty
 
     Try
 
@@ -131,18 +130,18 @@ Public Class cFunc
       Dim req As HttpWebRequest = WebRequest.Create(strURL)
       Dim response As HttpWebResponse = req.GetResponse
       Dim stream As IO.StreamReader = New IO.StreamReader(response.GetResponseStream())
-      strVersionData = stream.ReadToEnd
+      strData = stream.ReadToEnd
       stream.Close()
 
     Catch ex As Exception
 
       ' Every failure, including HTTP error statuses that make GetResponse throw, returns "0"
       ' instead of an exception. A body of "0" looks the same to callers.
-      strVersionData = "0"
+      strData = "0"
 
     End Try
 
-    Return strVersionData
+    Return strData
 
   End Function
 

@@ -59,14 +59,11 @@ Public Class Settings
     End Sub
 
     Public Sub SaveFormRectangle(ByVal frm As Form)
-        Dim strValue As String
-
         ' Bounds are written only for a visible, normal window. Maximized or minimized bounds
         ' would otherwise replace the restored size, and the last normal rectangle on file is
         ' kept.
         If frm.WindowState = FormWindowState.Normal AndAlso frm.Visible Then
-            strValue = frm.Left & "|" & frm.Top & "|" & frm.Width & "|" & frm.Height
-            cIni.WriteKey(mstrSection, frm.Name.Substring(3) & mstrRectangle, strValue)
+            cIni.WriteKey(mstrSection, frm.Name.Substring(3) & mstrRectangle, frm.Left & "|" & frm.Top & "|" & frm.Width & "|" & frm.Height)
         End If
     End Sub
 
