@@ -1,5 +1,5 @@
 ''' <summary>
-''' The document model under jobs 7 to 13: XmlTreeView keeps folders in tree and document,
+''' The document model: XmlTreeView keeps folders in tree and document,
 ''' XmlListView shows, sorts and moves the rows of the selected folder.
 ''' </summary>
 Public Class DocumentModelTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 3, 4, 5 and 27: new document, open, save / save as, exit; and the recent-files list.
+''' New document, open, save / save as, exit; and the recent-files list.
 ''' </summary>
 Public Class DocumentTests
     Private Shared Sub EditFirstItem(ByVal frm As frmMain, ByVal strText As String)
@@ -7,7 +7,7 @@ Public Class DocumentTests
         frm.txtDescription.Text = strText
     End Sub
 
-    ''' <summary>Job 3: Cancel keeps the edited document, No drops the edits for a new one.</summary>
+    ''' <summary>Cancel keeps the edited document, No drops the edits for a new one.</summary>
     <Fact>
     Public Sub NewDocumentAsksToSaveChanges()
         Dim frm As frmMain = StartMainWindow()
@@ -26,7 +26,7 @@ Public Class DocumentTests
         Assert.EndsWith(" - Untitled.ftdf", frm.Text)
     End Sub
 
-    ''' <summary>Job 4: File > Open's dialog, then the split button's recent file and Remove All Files.</summary>
+    ''' <summary>File > Open's dialog, then the split button's recent file and Remove All Files.</summary>
     <Fact>
     Public Sub OpenFileByDialogAndRecentFiles()
         Dim strFile As String = CopyOfSample("ts_open.ftdf")
@@ -51,7 +51,7 @@ Public Class DocumentTests
         File.Delete(strFile)
     End Sub
 
-    ''' <summary>Job 4: a file dropped on the tree, the list or the text box is opened.</summary>
+    ''' <summary>A file dropped on the tree, the list or the text box is opened.</summary>
     <Fact>
     Public Sub DroppedFileOpens()
         Dim strFile As String = CopyOfSample("ts_drop.ftdf")
@@ -99,7 +99,7 @@ Public Class DocumentTests
         File.Delete(strJunk)
     End Sub
 
-    ''' <summary>Job 5: Save As writes plain XML and names the file in the title; Save writes it again.</summary>
+    ''' <summary>Save As writes plain XML and names the file in the title; Save writes it again.</summary>
     <Fact>
     Public Sub SaveAsWritesPlainXmlAndTitleShowsFile()
         Dim strFile As String = Path.Combine(Path.GetTempPath(), "ts_saved.ftdf")
@@ -136,7 +136,7 @@ Public Class DocumentTests
         Assert.True(frm.tvTreeView1.Changed)
     End Sub
 
-    ''' <summary>Job 27: Exit asks to save changes (Cancel stays), saves the file and the settings.</summary>
+    ''' <summary>Exit asks to save changes (Cancel stays), saves the file and the settings.</summary>
     <Fact>
     Public Sub ExitAsksToSaveChangesAndSavesSettings()
         Dim strFile As String = CopyOfSample("ts_exit.ftdf")

@@ -1,7 +1,7 @@
 Imports System.Drawing
 
 ''' <summary>
-''' Jobs 7 to 13: add a folder or an item, repeat an item, rename, delete, move, edit the text.
+''' Add a folder or an item, repeat an item, rename, delete, move, edit the text.
 ''' </summary>
 Public Class EditTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 19-21: the global hotkeys, pressed on the X display (xdotool) and received through the
+''' The global hotkeys, pressed on the X display (xdotool) and received through the
 ''' stand-in of user32.dll, as in the running program.
 ''' </summary>
 Public Class HotkeyTests

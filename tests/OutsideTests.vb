@@ -5,14 +5,14 @@ Imports System.Net.Sockets
 Imports System.Reflection
 
 ''' <summary>
-''' Jobs 2, 18 and 22 to 26: the command line, sending a text, the tray icon, the update check, the
+''' The command line, sending a text, the tray icon, the update check, the
 ''' About box, Donate and the help file. Opening a URL or a document ends in Process.Start, which
 ''' this Mono refuses with Win32Exception: those tests check that the exception comes from
 ''' Process.Start called by the program's handler.
 ''' </summary>
 Public Class OutsideTests
 
-    ' ---- Job 2: command line ----
+    ' ---- command line ----
 
     <Fact>
     Public Sub CommandLineOpensFileWithItsPassword()
@@ -68,7 +68,7 @@ Public Class OutsideTests
         End Try
     End Sub
 
-    ' ---- Job 18: send the selected item's text ----
+    ' ---- send the selected item's text ----
 
     <Fact>
     Public Sub SendPastesTextIntoTheFocusedProgramAndRestoresClipboard()
@@ -127,7 +127,7 @@ Public Class OutsideTests
         txtTarget.FindForm().Close()
     End Sub
 
-    ' ---- Job 22: tray icon ----
+    ' ---- tray icon ----
 
     <Fact>
     Public Sub ClosingHidesInTrayWhoseMenuOpensAndExits()
@@ -160,7 +160,7 @@ Public Class OutsideTests
         Assert.True(frm.IsDisposed)
     End Sub
 
-    ' ---- Job 23: check for updates ----
+    ' ---- check for updates ----
 
     <Fact>
     Public Sub UpdateCheckOffersANewerVersionWhoseDownloadOpensItsLink()
@@ -233,7 +233,7 @@ Public Class OutsideTests
         End Try
     End Sub
 
-    ' ---- Job 24: About box ----
+    ' ---- About box ----
 
     <Fact>
     Public Sub AboutBoxShowsVersionAndOpensItsLinksAndDonation()
@@ -257,7 +257,7 @@ Public Class OutsideTests
         Assert.Contains("frmMain.OpenDonateWebPage", lstThrown(2).StackTrace)
     End Sub
 
-    ' ---- Job 25: Donate ----
+    ' ---- Donate ----
 
     <Fact>
     Public Sub DonateTextAnimatesWhileHelpMenuIsOpenAndOpensThePage()
@@ -286,7 +286,7 @@ Public Class OutsideTests
         Assert.Equal({1, 2, 3, 4, 5, 5, 4, 3, 2, 1, 0, 1}, lstPadding)
     End Sub
 
-    ' ---- Job 26: help topics ----
+    ' ---- help topics ----
 
     <Fact>
     Public Sub HelpTopicsOpensReadmeChmOfTheProgramFolder()

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 6: set / change the password; an encrypted file asks for it (5 tries); Rijndael's errors.
+''' Set / change the password; an encrypted file asks for it (5 tries); Rijndael's errors.
 ''' </summary>
 Public Class PasswordTests
     ''' <summary>An answer for frmEnterPassword: notes the tries left it shows and enters strPassword.</summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 1: the main window opens with the last file as folder tree, item list and text box.
+''' The main window opens with the last file as folder tree, item list and text box.
 ''' </summary>
 Public Class StartTests
     <Fact>

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Jobs 14 to 17: Find / Find Next, the View menu, the Options dialog and the language file.
+''' Find / Find Next, the View menu, the Options dialog and the language file.
 ''' </summary>
 Public Class ViewOptionsTests
 
